@@ -79,7 +79,7 @@ Public Class MainForm
         Dim sourceView As ListView, targetView As ListView, browserTree As TreeView
         sourceView = nav_domaincontrollers1._sourceList
         targetView = nav_domaincontrollers1.targetList
-        browserTree = OuBrowser.ᝊ
+        browserTree = OuBrowser.OuTreeView
         OuBrowser.អ.ImageList = Icons
         browserTree.ImageList = Icons
         targetView.SmallImageList = Icons
@@ -113,13 +113,13 @@ Public Class MainForm
         OuBrowser.ឞ.Text = UiStrings.ᠢ
         OuBrowser.រ.Items.Clear()
         OuBrowser.រ.Items.Add(UiStrings.ᠤ)
-        OuBrowser.ᝊ.Nodes.Clear()
-        If Not OuBrowser.ហ = UiStrings.ᠦ Then
+        OuBrowser.OuTreeView.Nodes.Clear()
+        If Not OuBrowser.SelectedPath = UiStrings.ᠦ Then
             OuBrowser.អ.Nodes.Clear()
         End If
-        ' ហ records which account kind the browser was opened for. Refresh and Start read it later
+        ' SelectedPath records which account kind the browser was opened for. Refresh and Start read it later
         ' to choose between the computer panel and the user panel.
-        OuBrowser.ហ = UiStrings.ᠨ
+        OuBrowser.SelectedPath = UiStrings.ᠨ
         Dim domain As String
 
         For Each domain In ActiveDirectoryHelper.GetDomains()
@@ -141,11 +141,11 @@ Public Class MainForm
         OuBrowser.ឞ.Text = UiStrings.ᠬ
         OuBrowser.រ.Items.Clear()
         OuBrowser.រ.Items.Add(UiStrings.ᠮ)
-        OuBrowser.ᝊ.Nodes.Clear()
-        If OuBrowser.ហ = UiStrings.ᠰ Then
+        OuBrowser.OuTreeView.Nodes.Clear()
+        If OuBrowser.SelectedPath = UiStrings.ᠰ Then
             OuBrowser.អ.Nodes.Clear()
         End If
-        OuBrowser.ហ = UiStrings.ᠲ
+        OuBrowser.SelectedPath = UiStrings.ᠲ
         Dim domains As ArrayList = ActiveDirectoryHelper.GetDomains(), domain As String
         If domains IsNot Nothing Then
             For Each domain In domains
@@ -167,7 +167,7 @@ Public Class MainForm
             ActivatePanels(pnl_users, OuBrowser)
             btnRefresh.TextCtrl = UiStrings.ᡂ
         ElseIf nav_scanning.Visible Then
-            If OuBrowser.ហ = UiStrings.ᡄ Then
+            If OuBrowser.SelectedPath = UiStrings.ᡄ Then
                 ActivatePanels(pnl_users, nav_computer_properties1)
             Else
                 ActivatePanels(pnl_users, nav_user_properties)
@@ -203,7 +203,7 @@ Public Class MainForm
                 ' Reloading here restores the saved checkbox states before the filter panel is
                 ' shown.
                 LoadSettings()
-                If OuBrowser.ហ = UiStrings.ᡔ Then
+                If OuBrowser.SelectedPath = UiStrings.ᡔ Then
                     ActivatePanels(pnl_users, nav_computer_properties1)
                 Else
                     ActivatePanels(pnl_users, nav_user_properties)

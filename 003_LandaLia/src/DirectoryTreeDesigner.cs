@@ -334,6 +334,7 @@ namespace LandaLia
     {
         ImageAboveText,
         ImageBeforeText,
+        ImageLeftTextRight = ImageBeforeText,
         PlainText
     }
 
@@ -341,7 +342,8 @@ namespace LandaLia
     {
         Left,
         Center,
-        Right
+        Right,
+        FarCenter = Right
     }
 
     public enum ArrowDisplayStyle

@@ -1,0 +1,153 @@
+// Stand-in for ADSI's DirectorySearcher (System.DirectoryServices exists only on Windows): an LDAP
+// search on the stand-in directory through Novell.Directory.Ldap. As AD does, a filter item
+// (objectCategory=name) with a class name instead of a DN matches the entries of that class.
+// Only the members that the project calls are here.
+using System.Collections;
+using System.Collections.Generic;
+using System.Text.RegularExpressions;
+using Novell.Directory.Ldap;
+
+namespace System.DirectoryServices
+{
+    public enum SearchScope { Base = 0, OneLevel = 1, Subtree = 2 }
+
+    public class DirectorySearcher
+    {
+        readonly DirectoryEntry root;
+
+        public DirectorySearcher(DirectoryEntry searchRoot)
+        {
+            root = searchRoot;
+            Filter = "(objectClass=*)";
+            SearchScope = SearchScope.Subtree;
+        }
+
+        public string Filter { get; set; }
+        public SearchScope SearchScope { get; set; }
+
+        public SearchResultCollection FindAll()
+        {
+            string filter = Regex.Replace(Filter, @"\(objectCategory=([^=()]+)\)", "(objectClass=$1)", RegexOptions.IgnoreCase);
+            int scope = SearchScope == SearchScope.Base ? LdapConnection.SCOPE_BASE
+                      : SearchScope == SearchScope.OneLevel ? LdapConnection.SCOPE_ONE : LdapConnection.SCOPE_SUB;
+            var results = new List<SearchResult>();
+            LdapConnection conn = root.Connect();
+            try
+            {
+                LdapSearchResults found = conn.Search(root.Dn, scope, filter, Ldap.AllAttributes, false);
+                while (found.hasMore())
+                {
+                    LdapEntry entry = found.next();
+                    results.Add(new SearchResult(new DirectoryEntry(root, Ldap.AdDn(entry.DN), Ldap.Read(entry))));
+                }
+            }
+            catch (LdapException e) { throw Ldap.Fail(e); }
+            finally { conn.Disconnect(); }
+            return new SearchResultCollection(results);
+        }
+    }
+
+    public class SearchResultCollection : IEnumerable
+    {
+        readonly List<SearchResult> results;
+
+        internal SearchResultCollection(List<SearchResult> results)
+        {
+            this.results = results;
+        }
+
+        public int Count
+        {
+            get { return results.Count; }
+        }
+
+        public SearchResult this[int index]
+        {
+            get { return results[index]; }
+        }
+
+        public IEnumerator GetEnumerator()
+        {
+            return results.GetEnumerator();
+        }
+    }
+
+    public class SearchResult
+    {
+        readonly DirectoryEntry entry;
+
+        internal SearchResult(DirectoryEntry entry)
+        {
+            this.entry = entry;
+            Properties = new ResultPropertyCollection(entry.Cache);
+            Properties.Add("adspath", new List<object> { entry.Path });
+        }
+
+        public ResultPropertyCollection Properties { get; private set; }
+
+        public DirectoryEntry GetDirectoryEntry()
+        {
+            return entry.Rebind();
+        }
+    }
+
+    /// <summary>The attributes of a search result, with their names in lower case as ADSI gives them.</summary>
+    public class ResultPropertyCollection
+    {
+        readonly Dictionary<string, ResultPropertyValueCollection> values = new Dictionary<string, ResultPropertyValueCollection>(StringComparer.OrdinalIgnoreCase);
+
+        internal ResultPropertyCollection(Dictionary<string, List<object>> attributes)
+        {
+            foreach (KeyValuePair<string, List<object>> pair in attributes) Add(pair.Key, pair.Value);
+        }
+
+        internal void Add(string name, List<object> list)
+        {
+            values[name.ToLowerInvariant()] = new ResultPropertyValueCollection(list);
+        }
+
+        public ResultPropertyValueCollection this[string name]
+        {
+            get
+            {
+                ResultPropertyValueCollection list;
+                return values.TryGetValue(name, out list) ? list : new ResultPropertyValueCollection(new List<object>());
+            }
+        }
+
+        public ICollection PropertyNames
+        {
+            get { return values.Keys; }
+        }
+
+        public bool Contains(string propertyName)
+        {
+            return values.ContainsKey(propertyName);
+        }
+    }
+
+    public class ResultPropertyValueCollection : IEnumerable
+    {
+        readonly List<object> list;
+
+        internal ResultPropertyValueCollection(List<object> list)
+        {
+            this.list = list;
+        }
+
+        public int Count
+        {
+            get { return list.Count; }
+        }
+
+        public object this[int index]
+        {
+            get { return list[index]; }
+        }
+
+        public IEnumerator GetEnumerator()
+        {
+            return list.GetEnumerator();
+        }
+    }
+}
