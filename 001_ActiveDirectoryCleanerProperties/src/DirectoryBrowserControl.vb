@@ -91,6 +91,9 @@ Public Class DirectoryBrowserControl
         MainForm.CopyNodes(Host.OuBrowser.OuTreeView.Nodes, Picker.OuTreeView.Nodes)
 
         If Picker.ShowDialog = Windows.Forms.DialogResult.OK Then
+            ' Mono destroys a closed dialog's handles, and a tree view without one reports no
+            ' selected node until its handle is made again.
+            Picker.OuTreeView.Handle.ToString()
             ' The selected node's Tag must be the new parent's path string, and a node must be
             ' selected.
             Dim NewParent As New System.DirectoryServices.DirectoryEntry(DirectCast(Picker.OuTreeView.SelectedNode.Tag, String))

@@ -42,7 +42,7 @@ Public Class MainForm
     ''' The settings file sits in the folder of the running executable, not in a per-user folder.
     ''' </summary>
     Private _settingsPath As String = IO.Path.GetDirectoryName _
-        (Diagnostics.Process.GetCurrentProcess.MainModule.FileName) _
+        (Application.ExecutablePath) _
         & UiStrings.dh
     Private _scanLock As New Object
     Public Shared ScanThread As Thread = Nothing, ScanInProgress As Boolean = False,

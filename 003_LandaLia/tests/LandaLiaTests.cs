@@ -4,6 +4,8 @@ using System.Windows.Forms;
 using LandaLia;
 using Xunit;
 
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
 public class kButtonTests
 {
     class ClickableButton : kButton
