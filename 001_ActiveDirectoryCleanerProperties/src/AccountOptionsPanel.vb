@@ -58,7 +58,7 @@ Public Class AccountOptionsPanel
 
                 ' Without the 0x10 bit, the result is a single space rather than a time.
                 If varVal <> 0 Then
-                    Return ActiveDirectoryHelper.JoinFileTimeValues(child, UiStrings.FileTimeProperty3).ToString
+                    Return "!" & ActiveDirectoryHelper.JoinFileTimeValues(child, UiStrings.FileTimeProperty3)
                 Else
                     Return " "
                 End If
