@@ -765,10 +765,10 @@ Public Class MainForm
             Next
         Catch
         Finally
-            ' Keeps CompletedItems from passing TotalItems. With 4 paths, the bar shows 100, 75,
-            ' 50 and 25 as each one finishes.
+            ' Keeps CompletedItems from passing TotalItems. With 4 paths, the bar shows 25, 50,
+            ' 75 and 100 as each one finishes.
             If Not CompletedItems >= TotalItems Then
-                form.nav_scanning.ScanProgress.Value = 100 * (TotalItems - CompletedItems) \ TotalItems
+                form.nav_scanning.ScanProgress.Value = 100 * (CompletedItems + 1) \ TotalItems
                 CompletedItems += 1
             End If
 

@@ -131,6 +131,7 @@ Public Class JobTests
         Dim scanning As DirectoryBrowserControl = Part(Of DirectoryBrowserControl)(form, "nav_scanning")
         Assert.False(scanning.CancelButton.Visible)
         Assert.Equal(MainForm.TotalItems, MainForm.CompletedItems)
+        Assert.Equal(100, scanning.ScanProgress.Value)
     End Sub
 
     <Fact>
