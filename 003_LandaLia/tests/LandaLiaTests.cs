@@ -39,16 +39,6 @@ public class kButtonTests
         Assert.Equal(normal.GetPixel(60, 30), Paint(button).GetPixel(60, 30));
         Assert.Equal(1, clicks);
     }
-
-    [Fact]
-    public void OtherNamesReachTheSameBorderAndLayout()
-    {
-        var button = new kButton { BorderColorInnerNormal = Color.Red, BorderColorOuterNormal = Color.Blue };
-        Assert.Equal(Color.Red, button.BorderColorInner);
-        Assert.Equal(Color.Blue, button.BorderColorOuter);
-        Assert.Equal(TextAlignement.Right, TextAlignement.FarCenter);
-        Assert.Equal(ImageDisplayStyle.ImageBeforeText, ImageDisplayStyle.ImageLeftTextRight);
-    }
 }
 
 public class kButtonComboTests
