@@ -6,11 +6,7 @@ set -e
 cd "$(dirname "$0")"
 export TZ=UTC LANG=C.UTF-8 MONO_IOMAP=all
 eval "export $(stubs/directory/start.sh)"
-if [ -z "$DISPLAY" ]; then
-    Xvfb :97 -screen 0 1024x768x24 >/dev/null 2>&1 &
-    export DISPLAY=:97
-    sleep 1
-fi
+source ./display.sh
 dotnet build ActiveDirectoryCleaner.slnx -nologo -v quiet -clp:ErrorsOnly
 packages=$(dotnet nuget locals global-packages --list | sed 's/^global-packages: //')
 runner="$packages/xunit.runner.console/2.9.3/tools/net48"

@@ -11,11 +11,12 @@ state=${ADSI_STATE:-/tmp/adsi-standin}
 ports=("${ADSI_PORT1:-3891}" "${ADSI_PORT2:-3892}")
 schemas=/etc/ldap/schema
 
-for pid in "$state"/dc*/slapd.pid; do
-    [ -f "$pid" ] && kill "$(cat "$pid")" 2>/dev/null || true
-done
+pkill -f "slapd -f $state/" || true
 for i in 1 2; do
-    while ldapsearch -x -H "ldap://localhost:${ports[$i-1]}" -b "" -s base >/dev/null 2>&1; do sleep 0.2; done
+    for try in $(seq 50); do
+        ldapsearch -x -H "ldap://localhost:${ports[$i-1]}" -b "" -s base >/dev/null 2>&1 || break
+        sleep 0.2
+    done
 done
 rm -rf "$state"
 mkdir -p "$state"
