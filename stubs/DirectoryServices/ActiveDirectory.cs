@@ -27,11 +27,6 @@ namespace System.DirectoryServices.ActiveDirectory
             return new Forest(domain);
         }
 
-        public string Name
-        {
-            get { return name; }
-        }
-
         public DomainCollection Domains
         {
             get { return new DomainCollection(new Domain(name)); }
@@ -53,11 +48,6 @@ namespace System.DirectoryServices.ActiveDirectory
         internal DomainCollection(params Domain[] domains)
         {
             InnerList.AddRange(domains);
-        }
-
-        public Domain this[int index]
-        {
-            get { return (Domain)InnerList[index]; }
         }
     }
 }

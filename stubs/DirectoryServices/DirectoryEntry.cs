@@ -9,7 +9,7 @@ namespace System.DirectoryServices
 {
     public enum AuthenticationTypes { None = 0, Secure = 1, Encryption = 2, ReadonlyServer = 4, Anonymous = 16, FastBind = 32, Signing = 64, Sealing = 128, Delegation = 256, ServerBind = 512 }
 
-    public class DirectoryEntry : IDisposable
+    public class DirectoryEntry
     {
         readonly string user, password;
         string server, dn, path;
@@ -184,10 +184,6 @@ namespace System.DirectoryServices
             dn = rdn + "," + target;
             path = ChildPath(dn);
             cache = null;
-        }
-
-        public void Dispose()
-        {
         }
     }
 

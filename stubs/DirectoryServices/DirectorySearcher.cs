@@ -56,11 +56,6 @@ namespace System.DirectoryServices
             this.results = results;
         }
 
-        public int Count
-        {
-            get { return results.Count; }
-        }
-
         public SearchResult this[int index]
         {
             get { return results[index]; }
@@ -133,11 +128,6 @@ namespace System.DirectoryServices
         internal ResultPropertyValueCollection(List<object> list)
         {
             this.list = list;
-        }
-
-        public int Count
-        {
-            get { return list.Count; }
         }
 
         public object this[int index]
