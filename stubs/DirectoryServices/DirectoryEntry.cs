@@ -136,11 +136,7 @@ namespace System.DirectoryServices
 
         internal string ServerName
         {
-            get
-            {
-                string domain = Environment.GetEnvironmentVariable("ADSI_DOMAIN");
-                return server == null || server.Equals(domain, StringComparison.OrdinalIgnoreCase) ? Environment.GetEnvironmentVariable("ADSI_SERVER") : server;
-            }
+            get { return Ldap.Resolve(server); }
         }
 
         /// <summary>Writes the changed properties to the directory.</summary>

@@ -38,12 +38,19 @@ namespace System.DirectoryServices
             }
         }
 
+        /// <summary>The domain controller that a path's server part reaches: the domain name and no
+        /// server at all reach ADSI_SERVER.</summary>
+        public static string Resolve(string server)
+        {
+            string domain = Environment.GetEnvironmentVariable("ADSI_DOMAIN");
+            if (server == null || (domain != null && server.Equals(domain, StringComparison.OrdinalIgnoreCase)))
+                return Environment.GetEnvironmentVariable("ADSI_SERVER");
+            return server;
+        }
+
         public static LdapConnection Connect(string server, string user, string password)
         {
-            string target = server;
-            string domain = Environment.GetEnvironmentVariable("ADSI_DOMAIN");
-            if (target == null || (domain != null && target.Equals(domain, StringComparison.OrdinalIgnoreCase)))
-                target = Environment.GetEnvironmentVariable("ADSI_SERVER");
+            string target = Resolve(server);
             if (string.IsNullOrEmpty(target))
                 throw new COMException("The specified domain either does not exist or could not be contacted.");
             int colon = target.LastIndexOf(':');
