@@ -24,15 +24,20 @@ Public Class TreeBrowser
         Dim domain As String = CStr(រ.SelectedItem)
         Dim root As System.DirectoryServices.DirectoryEntry = ActiveDirectoryHelper.ConnectToDomain(domain, UiStrings.ហᙂ, MainForm.SearchRoot, MainForm.SearchFilter)
         If root IsNot Nothing Then
-            Dim node As TreeNode = OuTreeView.Nodes.Add(domain)
-            node.Tag = root.Path
-            node.ImageIndex = ActiveDirectoryHelper.GetObjectKind(root.Name)
-            node.SelectedImageIndex = node.ImageIndex
+            Dim node As TreeNode = AddNode(OuTreeView.Nodes, domain, root.Path, ActiveDirectoryHelper.GetObjectKind(root.Name))
             LoadChildren(node)
             node.Expand()
         End If
         Cursor.Current = Cursors.Default
     End Sub
+
+    Private Shared Function AddNode(ByVal nodes As TreeNodeCollection, ByVal text As String, ByVal tag As Object, ByVal imageIndex As Integer) As TreeNode
+        Dim node As TreeNode = nodes.Add(text)
+        node.Tag = tag
+        node.ImageIndex = imageIndex
+        node.SelectedImageIndex = imageIndex
+        Return node
+    End Function
 
     Private Shared Sub LoadChildren(ByVal parent As TreeNode)
         Dim children As Hashtable = ActiveDirectoryHelper.GetChildEntries(CStr(parent.Tag))
@@ -40,11 +45,7 @@ Public Class TreeBrowser
         Dim names As New ArrayList(children.Keys)
         names.Sort()
         For Each name As String In names
-            Dim node As TreeNode = parent.Nodes.Add(name)
-            node.Tag = children(name)
-            node.ImageIndex = ActiveDirectoryHelper.GetObjectKind(name)
-            node.SelectedImageIndex = node.ImageIndex
-            LoadChildren(node)
+            LoadChildren(AddNode(parent.Nodes, name, children(name), ActiveDirectoryHelper.GetObjectKind(name)))
         Next
     End Sub
 
@@ -64,19 +65,13 @@ Public Class TreeBrowser
             If node.Text = domainNode.Text Then top = node
         Next
         If top Is Nothing Then
-            top = អ.Nodes.Add(domainNode.Text)
-            top.Tag = domainNode.Tag
-            top.ImageIndex = domainNode.ImageIndex
-            top.SelectedImageIndex = domainNode.ImageIndex
+            top = AddNode(អ.Nodes, domainNode.Text, domainNode.Tag, domainNode.ImageIndex)
         End If
         If selected Is domainNode Then
             top.Nodes.Clear()
             MainForm.CopyNodes(selected.Nodes, top.Nodes)
         Else
-            Dim copy As TreeNode = top.Nodes.Add(selected.Text)
-            copy.Tag = selected.Tag
-            copy.ImageIndex = selected.ImageIndex
-            copy.SelectedImageIndex = selected.ImageIndex
+            Dim copy As TreeNode = AddNode(top.Nodes, selected.Text, selected.Tag, selected.ImageIndex)
             MainForm.CopyNodes(selected.Nodes, copy.Nodes)
         End If
         top.Expand()
