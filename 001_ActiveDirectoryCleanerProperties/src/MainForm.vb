@@ -704,7 +704,11 @@ Public Class MainForm
             Dim entries As New ArrayList
             Dim grid As DataGridView, options As GroupBox, attributeNames As String()
 
-            GetScanTargets(form, target, grid, options, attributeNames)
+            ' Container threads touch the window (the grid's header here, the progress bar below)
+            ' one at a time.
+            SyncLock _sharedLock
+                GetScanTargets(form, target, grid, options, attributeNames)
+            End SyncLock
 
             'Open children
             For Each child As DirectoryEntry In container.Children
@@ -767,10 +771,12 @@ Public Class MainForm
         Finally
             ' Keeps CompletedItems from passing TotalItems. With 4 paths, the bar shows 25, 50,
             ' 75 and 100 as each one finishes.
-            If Not CompletedItems >= TotalItems Then
-                form.nav_scanning.ScanProgress.Value = 100 * (CompletedItems + 1) \ TotalItems
-                CompletedItems += 1
-            End If
+            SyncLock _sharedLock
+                If Not CompletedItems >= TotalItems Then
+                    form.nav_scanning.ScanProgress.Value = 100 * (CompletedItems + 1) \ TotalItems
+                    CompletedItems += 1
+                End If
+            End SyncLock
 
             running.Remove(self)
 

@@ -157,6 +157,10 @@ Public Class JobTests
         Click(form, "btnStart")
         Click(form, "btnStart")
         Dim scanning As DirectoryBrowserControl = Part(Of DirectoryBrowserControl)(form, "nav_scanning")
+        ' The user cancels a scan under way: its thread has begun and hidden the grid.
+        While scanning.Grid.Visible AndAlso MainForm.ScanInProgress
+            Threading.Thread.Sleep(1)
+        End While
         Raise(scanning, "CancelButton_Click")
         WaitForScan()
         Assert.Null(MainForm.ScanThread)

@@ -30,7 +30,8 @@ Friend Module TestHost
 
     Public Sub Click(ByVal form As MainForm, ByVal button As String)
         GetType(Control).GetMethod("OnClick", Flags).Invoke(Part(Of Control)(form, button), New Object() {EventArgs.Empty})
-        Application.DoEvents()
+        ' While a scan's threads write to the window, it is not pumped (see WaitForScan).
+        If Not MainForm.ScanInProgress Then Application.DoEvents()
     End Sub
 
     ''' <summary>A shown main window, started without a settings file unless keepSettings.</summary>
