@@ -45,9 +45,10 @@ namespace System.DirectoryServices
             return new DirectoryEntry(path, user, password);
         }
 
-        internal LdapConnection Connect()
+        /// <summary>Runs work on this entry's connection (see Ldap.Use).</summary>
+        internal T Use<T>(Func<LdapConnection, T> work)
         {
-            return Ldap.Connect(server, user, password);
+            return Ldap.Use(server, user, password, work);
         }
 
         bool IsRootDse
@@ -62,9 +63,7 @@ namespace System.DirectoryServices
             {
                 if (string.IsNullOrEmpty(dn))
                 {
-                    LdapConnection conn = Connect();
-                    try { dn = Ldap.AdDn(Ldap.DefaultNamingContext(conn)); }
-                    finally { conn.Disconnect(); }
+                    dn = Use(conn => Ldap.AdDn(Ldap.DefaultNamingContext(conn)));
                 }
                 return dn;
             }
@@ -76,14 +75,8 @@ namespace System.DirectoryServices
             {
                 if (cache == null)
                 {
-                    LdapConnection conn = Connect();
-                    try
-                    {
-                        cache = IsRootDse ? Ldap.Read(conn.Read("", Ldap.RootDseAttributes))
-                                          : Ldap.Read(conn.Read(Dn, Ldap.AllAttributes));
-                    }
-                    catch (LdapException e) { throw Ldap.Fail(e); }
-                    finally { conn.Disconnect(); }
+                    string entryDn = IsRootDse ? "" : Dn;
+                    cache = Use(conn => Ldap.Read(conn.Read(entryDn, IsRootDse ? Ldap.RootDseAttributes : Ldap.AllAttributes)));
                 }
                 return cache;
             }
@@ -146,37 +139,31 @@ namespace System.DirectoryServices
             var mods = new List<LdapModification>();
             foreach (string name in changed)
                 mods.Add(new LdapModification(LdapModification.REPLACE, Ldap.Attribute(name, Cache[name])));
-            LdapConnection conn = Connect();
-            try { conn.Modify(Dn, mods.ToArray()); }
-            catch (LdapException e) { throw Ldap.Fail(e); }
-            finally { conn.Disconnect(); }
+            string entryDn = Dn;
+            Use(conn => { conn.Modify(entryDn, mods.ToArray()); return true; });
             changed.Clear();
         }
 
         /// <summary>Deletes the entry with everything below it.</summary>
         public void DeleteTree()
         {
-            LdapConnection conn = Connect();
-            try
+            string top = Dn;
+            Use(conn =>
             {
                 var below = new List<string>();
-                LdapSearchResults found = conn.Search(Dn, LdapConnection.SCOPE_SUB, "(objectClass=*)", new[] { "1.1" }, false);
+                LdapSearchResults found = conn.Search(top, LdapConnection.SCOPE_SUB, "(objectClass=*)", new[] { "1.1" }, false);
                 while (found.hasMore()) below.Add(found.next().DN);
                 below.Sort((a, b) => b.Length.CompareTo(a.Length));
                 foreach (string entryDn in below) conn.Delete(entryDn);
-            }
-            catch (LdapException e) { throw Ldap.Fail(e); }
-            finally { conn.Disconnect(); }
+                return true;
+            });
         }
 
         /// <summary>Moves the entry below another container.</summary>
         public void MoveTo(DirectoryEntry newParent)
         {
-            string rdn = Ldap.Rdn(Dn), target = newParent.Dn;
-            LdapConnection conn = Connect();
-            try { conn.Rename(Dn, rdn, target, true); }
-            catch (LdapException e) { throw Ldap.Fail(e); }
-            finally { conn.Disconnect(); }
+            string entryDn = Dn, rdn = Ldap.Rdn(entryDn), target = newParent.Dn;
+            Use(conn => { conn.Rename(entryDn, rdn, target, true); return true; });
             dn = rdn + "," + target;
             path = ChildPath(dn);
             cache = null;
@@ -195,20 +182,18 @@ namespace System.DirectoryServices
 
         public IEnumerator GetEnumerator()
         {
-            var list = new List<DirectoryEntry>();
-            LdapConnection conn = parent.Connect();
-            try
+            string parentDn = parent.Dn;
+            return parent.Use(conn =>
             {
-                LdapSearchResults found = conn.Search(parent.Dn, LdapConnection.SCOPE_ONE, "(objectClass=*)", Ldap.AllAttributes, false);
+                var list = new List<DirectoryEntry>();
+                LdapSearchResults found = conn.Search(parentDn, LdapConnection.SCOPE_ONE, "(objectClass=*)", Ldap.AllAttributes, false);
                 while (found.hasMore())
                 {
                     LdapEntry entry = found.next();
                     list.Add(new DirectoryEntry(parent, Ldap.AdDn(entry.DN), Ldap.Read(entry)));
                 }
-            }
-            catch (LdapException e) { throw Ldap.Fail(e); }
-            finally { conn.Disconnect(); }
-            return list.GetEnumerator();
+                return list;
+            }).GetEnumerator();
         }
     }
 
@@ -239,14 +224,14 @@ namespace System.DirectoryServices
         /// <summary>Binds, then names the domain controller that answered.</summary>
         public string GetCurrentServerName()
         {
-            entry.Connect().Disconnect();
+            entry.Use(conn => conn.Connected);
             return entry.ServerName;
         }
 
         /// <summary>A simple LDAP bind never authenticates the server.</summary>
         public bool IsMutuallyAuthenticated()
         {
-            entry.Connect().Disconnect();
+            entry.Use(conn => conn.Connected);
             return false;
         }
     }

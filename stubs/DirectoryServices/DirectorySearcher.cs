@@ -30,19 +30,18 @@ namespace System.DirectoryServices
             string filter = Regex.Replace(Filter, @"\(objectCategory=([^=()]+)\)", "(objectClass=$1)", RegexOptions.IgnoreCase);
             int scope = SearchScope == SearchScope.Base ? LdapConnection.SCOPE_BASE
                       : SearchScope == SearchScope.OneLevel ? LdapConnection.SCOPE_ONE : LdapConnection.SCOPE_SUB;
-            var results = new List<SearchResult>();
-            LdapConnection conn = root.Connect();
-            try
+            string rootDn = root.Dn;
+            var results = root.Use(conn =>
             {
-                LdapSearchResults found = conn.Search(root.Dn, scope, filter, Ldap.AllAttributes, false);
+                var list = new List<SearchResult>();
+                LdapSearchResults found = conn.Search(rootDn, scope, filter, Ldap.AllAttributes, false);
                 while (found.hasMore())
                 {
                     LdapEntry entry = found.next();
-                    results.Add(new SearchResult(new DirectoryEntry(root, Ldap.AdDn(entry.DN), Ldap.Read(entry))));
+                    list.Add(new SearchResult(new DirectoryEntry(root, Ldap.AdDn(entry.DN), Ldap.Read(entry))));
                 }
-            }
-            catch (LdapException e) { throw Ldap.Fail(e); }
-            finally { conn.Disconnect(); }
+                return list;
+            });
             return new SearchResultCollection(results);
         }
     }

@@ -48,11 +48,46 @@ namespace System.DirectoryServices
             return server;
         }
 
-        public static LdapConnection Connect(string server, string user, string password)
+        static readonly Dictionary<string, LdapConnection> connections = new Dictionary<string, LdapConnection>();
+
+        /// <summary>
+        /// Runs one piece of work on the connection for this server and these credentials. The
+        /// connection is made and bound once and then kept, and one piece of work at a time uses it:
+        /// Mono's Novell.Directory.Ldap fails on its reader thread when a connection closes while a
+        /// reply is still being handed over. A connection that the server dropped is made anew.
+        /// </summary>
+        public static T Use<T>(string server, string user, string password, Func<LdapConnection, T> work)
         {
             string target = Resolve(server);
             if (string.IsNullOrEmpty(target))
                 throw new COMException("The specified domain either does not exist or could not be contacted.");
+            string key = target + "\n" + user + "\n" + password;
+            LdapConnection conn;
+            lock (connections)
+            {
+                if (!connections.TryGetValue(key, out conn))
+                {
+                    conn = Connect(target, user, password);
+                    connections[key] = conn;
+                }
+            }
+            lock (conn)
+            {
+                try
+                {
+                    return work(conn);
+                }
+                catch (LdapException e)
+                {
+                    if (e.ResultCode == LdapException.CONNECT_ERROR || e.ResultCode == LdapException.SERVER_DOWN)
+                        lock (connections) connections.Remove(key);
+                    throw Fail(e);
+                }
+            }
+        }
+
+        static LdapConnection Connect(string target, string user, string password)
+        {
             int colon = target.LastIndexOf(':');
             string host = colon < 0 ? target : target.Substring(0, colon);
             int port = colon < 0 ? 389 : int.Parse(target.Substring(colon + 1), CultureInfo.InvariantCulture);
@@ -66,7 +101,7 @@ namespace System.DirectoryServices
             }
             catch (LdapException e)
             {
-                conn.Disconnect();
+                // A connection whose bind failed is left to the collector; see Use.
                 throw Fail(e);
             }
         }
@@ -78,7 +113,15 @@ namespace System.DirectoryServices
             string name = user.Substring(user.IndexOf('\\') + 1);
             string filter = "(|(sAMAccountName=" + Escape(name) + ")(userPrincipalName=" + Escape(name) + "))";
             var found = conn.Search(DefaultNamingContext(conn), LdapConnection.SCOPE_SUB, filter, new[] { "1.1" }, false);
-            return found.hasMore() ? found.next().DN : user;
+            // Every reply is read before the connection closes: Novell's reader thread fails on
+            // a reply that arrives for a search already left.
+            string dn = user;
+            while (found.hasMore())
+            {
+                string next = found.next().DN;
+                if (dn == user) dn = next;
+            }
+            return dn;
         }
 
         public static string DefaultNamingContext(LdapConnection conn)
