@@ -29,11 +29,11 @@ public class ADQueryUserTests
     {
         ADQueryUser.SetStringProperty("description", "Moved to support", "bob");
         ADQueryUser.SetMultiValuedStringProperty("otherTelephone", "1|2|3", "bob");
-        ADQueryUser.SetByteProperty("objectGUID", new byte[] { 1, 2, 3, 250 }, "bob");
+        ADQueryUser.SetByteProperty("jpegPhoto", new byte[] { 1, 2, 3, 250 }, "bob");
         ADQueryUser.SetLargeIntProperty("accountExpires", 8589934591L, "bob");
         Assert.Equal("Moved to support", ADQueryUser.GetStringProperty("description", "bob"));
         Assert.Equal("1|2|3|", ADQueryUser.GetMultiValuedStringProperty("otherTelephone", "bob"));
-        Assert.Equal(new byte[] { 1, 2, 3, 250 }, ADQueryUser.GetByteProperty("objectGUID", "bob"));
+        Assert.Equal(new byte[] { 1, 2, 3, 250 }, ADQueryUser.GetByteProperty("jpegPhoto", "bob"));
         Assert.Equal(8589934591L, ADQueryUser.GetLargeIntProperty("accountExpires", "bob"));
     }
 

@@ -92,6 +92,10 @@ namespace System.DirectoryServices
             string host = colon < 0 ? target : target.Substring(0, colon);
             int port = colon < 0 ? 389 : int.Parse(target.Substring(colon + 1), CultureInfo.InvariantCulture);
             var conn = new LdapConnection();
+            // ADSI hands over every result however many there are: no client-side limit.
+            LdapSearchConstraints unlimited = conn.SearchConstraints;
+            unlimited.MaxResults = 0;
+            conn.Constraints = unlimited;
             try
             {
                 conn.Connect(host, port);
@@ -187,7 +191,8 @@ namespace System.DirectoryServices
         {
             var list = new List<object>();
             string syntax = Syntax(attribute.Name);
-            if (syntax.EndsWith(".40") || syntax.EndsWith(".5"))
+            // Octet strings, and what AD holds as octets: binary, JPEG and certificates.
+            if (syntax.EndsWith(".40") || syntax.EndsWith(".5") || syntax.EndsWith(".28") || syntax.EndsWith(".8"))
             {
                 foreach (sbyte[] raw in attribute.ByteValueArray)
                 {

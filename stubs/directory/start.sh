@@ -46,6 +46,8 @@ moduleload back_mdb
 pidfile $dir/slapd.pid
 argsfile $dir/slapd.args
 rootDSE $here/rootdse.ldif
+# AD hands over every child of a container, however many.
+sizelimit unlimited
 # Writes without credentials stand for ADSI's bind as the signed-in Windows user.
 allow update_anon
 database mdb
