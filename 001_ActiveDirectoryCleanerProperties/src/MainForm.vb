@@ -85,8 +85,9 @@ Public Class MainForm
         targetView.SmallImageList = Icons
         sourceView.SmallImageList = Icons
 
-        ' Scan threads write to the grid, the progress bar and the cancel button directly. This
-        ' turns off the check that would otherwise throw on those calls.
+        ' Scan threads hand their writes to the grid, the progress bar and the cancel button to the
+        ' window's thread (Invoke) and only read the option checkboxes themselves. This turns off
+        ' the check on those reads.
         CheckForIllegalCrossThreadCalls = False
 
         nav_scanning.Host = Me
@@ -500,7 +501,8 @@ Public Class MainForm
     Private Shared Sub ScanWorker(ByVal state As Object)
         Dim queue As Queue = CType(state, Queue)
         Dim threadDone As New ManualResetEvent(False), finishedEvent As ManualResetEvent = Nothing
-        Dim running As New Hashtable(1024, 0.5F)
+        ' Container threads remove themselves from running while this thread adds and aborts them.
+        Dim running As Hashtable = Hashtable.Synchronized(New Hashtable(1024, 0.5F))
         Dim idleThread As Thread = Nothing, form As MainForm = Nothing, target As String = ""
 
         Dim results As New Hashtable(1024, 0.5F), grid As DataGridView = Nothing, options As GroupBox = Nothing
@@ -515,7 +517,8 @@ Public Class MainForm
             finishedEvent = CType(queue.Dequeue(), ManualResetEvent)
             target = CType(queue.Dequeue(), String)
 
-            GetScanTargets(form, target, grid, options, columnNames)
+            ' Whatever touches the window runs on the window's thread.
+            form.Invoke(New MethodInvoker(Sub() GetScanTargets(form, target, grid, options, columnNames)))
 
             ' Forced to at least 1 so the progress division in ScanContainer never divides by
             ' zero.
@@ -524,6 +527,7 @@ Public Class MainForm
 
             With form.nav_scanning
 
+                form.Invoke(New MethodInvoker(Sub()
                 .Grid.Hide()
                 Try
                     ' Columns 0 to 2 are fixed. Each checked option adds one column after them, in
@@ -542,6 +546,7 @@ Public Class MainForm
                     Next
                 Finally
                 End Try
+                End Sub))
 
                 While queue.Count > 0
                     Dim path As String = CStr(queue.Dequeue())
@@ -574,7 +579,7 @@ Public Class MainForm
         Catch
         Finally
             'Abort all threads
-            For Each runningThread In running.Keys
+            For Each runningThread In CType(running.Clone(), Hashtable).Keys
                 runningThread.Abort()
             Next
             Try
@@ -584,6 +589,7 @@ Public Class MainForm
 
             ' Rows are built from whatever results exist, even when the scan loop failed or was
             ' cut short.
+            form.Invoke(New MethodInvoker(Sub()
             For Each key In results.Keys
 
 
@@ -681,6 +687,7 @@ Public Class MainForm
             form.nav_scanning.CancelButton.Hide()
             form.nav_scanning.Grid.Show()
             form.BringToFront()
+            End Sub))
             ScanInProgress = False
         End Try
     End Sub
@@ -704,11 +711,8 @@ Public Class MainForm
             Dim entries As New ArrayList
             Dim grid As DataGridView, options As GroupBox, attributeNames As String()
 
-            ' Container threads touch the window (the grid's header here, the progress bar below)
-            ' one at a time.
-            SyncLock _sharedLock
-                GetScanTargets(form, target, grid, options, attributeNames)
-            End SyncLock
+            ' The grid's header is set on the window's thread.
+            form.Invoke(New MethodInvoker(Sub() GetScanTargets(form, target, grid, options, attributeNames)))
 
             'Open children
             For Each child As DirectoryEntry In container.Children
@@ -771,12 +775,13 @@ Public Class MainForm
         Finally
             ' Keeps CompletedItems from passing TotalItems. With 4 paths, the bar shows 25, 50,
             ' 75 and 100 as each one finishes.
-            SyncLock _sharedLock
+            ' The bar is set on the window's thread, where nothing waits for it.
+            form.BeginInvoke(New MethodInvoker(Sub()
                 If Not CompletedItems >= TotalItems Then
                     form.nav_scanning.ScanProgress.Value = 100 * (CompletedItems + 1) \ TotalItems
                     CompletedItems += 1
                 End If
-            End SyncLock
+            End Sub))
 
             running.Remove(self)
 

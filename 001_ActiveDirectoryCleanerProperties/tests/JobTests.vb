@@ -149,7 +149,15 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub ScanOfMoreThanAThousandAccountsFillsTheGrid()
+        AddAccounts(1100)
+        Scan(form, False, "OU=Generated", 3)
+        Assert.Equal(1100, Grid(form).Rows.Count)
+    End Sub
+
+    <Fact>
     Public Sub CancelEndsTheScanAndKeepsWhatItFound()
+        AddAccounts(1100)
         Click(form, "btnShowUsers")
         form.OuBrowser.រ.SelectedIndex = 1
         form.OuBrowser.OuTreeView.SelectedNode = form.OuBrowser.OuTreeView.Nodes(0)
@@ -159,7 +167,7 @@ Public Class JobTests
         Dim scanning As DirectoryBrowserControl = Part(Of DirectoryBrowserControl)(form, "nav_scanning")
         ' The user cancels a scan under way: its thread has begun and hidden the grid.
         While scanning.Grid.Visible AndAlso MainForm.ScanInProgress
-            Threading.Thread.Sleep(1)
+            Application.DoEvents()
         End While
         Raise(scanning, "CancelButton_Click")
         WaitForScan()

@@ -30,8 +30,7 @@ Friend Module TestHost
 
     Public Sub Click(ByVal form As MainForm, ByVal button As String)
         GetType(Control).GetMethod("OnClick", Flags).Invoke(Part(Of Control)(form, button), New Object() {EventArgs.Empty})
-        ' While a scan's threads write to the window, it is not pumped (see WaitForScan).
-        If Not MainForm.ScanInProgress Then Application.DoEvents()
+        Application.DoEvents()
     End Sub
 
     ''' <summary>A shown main window, started without a settings file unless keepSettings.</summary>
@@ -45,12 +44,35 @@ Friend Module TestHost
 
     Public Sub WaitForScan()
         Dim until As Date = Date.Now.AddSeconds(60)
-        ' The scan threads write to the grid themselves; the window is not pumped meanwhile.
+        ' The window pumps its messages meanwhile, as a running program does: the scan threads
+        ' hand their writes to it.
         While (MainForm.ScanInProgress OrElse MainForm.ScanThread IsNot Nothing) AndAlso Date.Now < until
-            Threading.Thread.Sleep(20)
+            Application.DoEvents()
+            Threading.Thread.Sleep(1)
         End While
         Application.DoEvents()
         Assert.False(MainForm.ScanInProgress, "the scan ends")
+    End Sub
+
+    ''' <summary>
+    ''' Adds OU=Generated with count user accounts to the first stand-in controller, through
+    ''' ldapadd as the directory's administrator.
+    ''' </summary>
+    Public Sub AddAccounts(ByVal count As Integer)
+        Dim ldif As New Text.StringBuilder("dn: OU=Generated,DC=example,DC=test" & vbLf & "objectClass: organizationalUnit" & vbLf & "ou: Generated" & vbLf)
+        For index As Integer = 1 To count
+            ldif.Append(vbLf & "dn: CN=User" & index & ",OU=Generated,DC=example,DC=test" & vbLf & "objectClass: user" & vbLf & "objectClass: extensibleObject" & vbLf &
+                        "cn: User" & index & vbLf & "sn: User" & vbLf & "sAMAccountName: user" & index & vbLf & "userAccountControl: 512" & vbLf & "instanceType: 4" & vbLf &
+                        "nTSecurityDescriptor:: AQAEgA==" & vbLf & "objectCategory: CN=Person,CN=Schema,CN=Configuration,DC=example,DC=test" & vbLf)
+        Next
+        Dim start As New ProcessStartInfo("ldapadd", "-x -c -H ldap://" & Environment.GetEnvironmentVariable("ADSI_SERVER") & " -D CN=admin,DC=example,DC=test -w secret") With
+            {.UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True}
+        Using ldapadd As Process = Process.Start(start)
+            ldapadd.StandardInput.Write(ldif.ToString())
+            ldapadd.StandardInput.Close()
+            ldapadd.StandardOutput.ReadToEnd()
+            ldapadd.WaitForExit()
+        End Using
     End Sub
 
     Public Function FindNode(ByVal nodes As TreeNodeCollection, ByVal text As String) As TreeNode
