@@ -3,7 +3,7 @@
 # there is no display (it prints the display it takes; a screenshot: import -display D -window root shot.png).
 set -e
 cd "$(dirname "$0")"
-export MONO_IOMAP=all TEMP=${TEMP:-/tmp}
+export MONO_IOMAP=all TEMP=${TEMP:-/tmp} PATH="$PWD/stubs/viewer:$PATH"
 eval "export $(stubs/directory/start.sh)"
 source ./display.sh
 echo "DISPLAY=$DISPLAY"

@@ -4,7 +4,7 @@
 # "N passed, N failed". Exits non-zero when a build or a test fails.
 set -e
 cd "$(dirname "$0")"
-export TZ=UTC LANG=C.UTF-8 MONO_IOMAP=all
+export TZ=UTC LANG=C.UTF-8 MONO_IOMAP=all PATH="$PWD/stubs/viewer:$PATH"
 eval "export $(stubs/directory/start.sh)"
 source ./display.sh
 dotnet build ActiveDirectoryCleaner.slnx -nologo -v quiet -clp:ErrorsOnly

@@ -231,8 +231,19 @@ Public Class JobTests
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString())
         IO.Directory.CreateDirectory(folder)
         Environment.SetEnvironmentVariable("TEMP", folder)
-        Assert.Throws(Of ComponentModel.Win32Exception)(Sub() Raise(Part(Of DirectoryBrowserControl)(form, "nav_scanning"), "ViewMenuItem_Click"))
-        Assert.Equal(csv, IO.File.ReadAllText(IO.Directory.GetFiles(folder, "*.csv")(0), Text.Encoding.Default))
+        ' A viewer of the test's own, first on PATH, notes the file that it is started with.
+        Dim viewer As String = IO.Path.Combine(folder, UiStrings.ViewerProgram)
+        IO.File.WriteAllText(viewer, "#!/bin/sh" & vbLf & "echo ""$1"" > ""$0.viewed""" & vbLf)
+        Process.Start("chmod", "+x " & viewer).WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", folder & IO.Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
+        Raise(Part(Of DirectoryBrowserControl)(form, "nav_scanning"), "ViewMenuItem_Click")
+        Dim written As String = IO.Directory.GetFiles(folder, "*.csv")(0)
+        Assert.Equal(csv, IO.File.ReadAllText(written, Text.Encoding.Default))
+        Dim until As Date = Date.Now.AddSeconds(10)
+        While Not IO.File.Exists(viewer & ".viewed") AndAlso Date.Now < until
+            Threading.Thread.Sleep(20)
+        End While
+        Assert.Equal(written, IO.File.ReadAllText(viewer & ".viewed").TrimEnd())
     End Sub
 
     <Fact>
