@@ -65,12 +65,12 @@ Friend Module TestHost
                         "cn: User" & index & vbLf & "sn: User" & vbLf & "sAMAccountName: user" & index & vbLf & "userAccountControl: 512" & vbLf & "instanceType: 4" & vbLf &
                         "nTSecurityDescriptor:: AQAEgA==" & vbLf & "objectCategory: CN=Person,CN=Schema,CN=Configuration,DC=example,DC=test" & vbLf)
         Next
-        Dim start As New ProcessStartInfo("ldapadd", "-x -c -H ldap://" & Environment.GetEnvironmentVariable("ADSI_SERVER") & " -D CN=admin,DC=example,DC=test -w secret") With
-            {.UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True}
+        ' Entries that a test before added already are skipped quietly.
+        Dim start As New ProcessStartInfo("sh", "-c ""ldapadd -x -c -H ldap://" & Environment.GetEnvironmentVariable("ADSI_SERVER") & " -D CN=admin,DC=example,DC=test -w secret >/dev/null 2>&1""") With
+            {.UseShellExecute = False, .RedirectStandardInput = True}
         Using ldapadd As Process = Process.Start(start)
             ldapadd.StandardInput.Write(ldif.ToString())
             ldapadd.StandardInput.Close()
-            ldapadd.StandardOutput.ReadToEnd()
             ldapadd.WaitForExit()
         End Using
     End Sub
