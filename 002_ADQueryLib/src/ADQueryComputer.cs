@@ -18,12 +18,12 @@ namespace ADQueryLib
         {
             ArrayList Domains = new ArrayList();
 
-            Forest CurrentForest = Forest.GetCurrentForest();
+            using Forest CurrentForest = Forest.GetCurrentForest();
 
             DomainCollection Doms = CurrentForest.Domains;
             foreach (Domain dom in Doms)
             {
-                Domains.Add(dom.Name);
+                using (dom) Domains.Add(dom.Name);
             }
 				
             return Domains;
@@ -36,7 +36,7 @@ namespace ADQueryLib
         /// </summary>
         public static string DirectoryEntryConfigurationSettings(string domainADsPath)
         {
-            DirectoryEntry DomainObj = new DirectoryEntry(domainADsPath);
+            using DirectoryEntry DomainObj = new DirectoryEntry(domainADsPath);
             DirectoryEntryConfiguration config = DomainObj.Options;
             
             StringBuilder sb = new StringBuilder();
@@ -101,26 +101,26 @@ namespace ADQueryLib
                     domEntry = new DirectoryEntry("LDAP://" + DomainName);
                 }
 
-                DirectorySearcher Query = new DirectorySearcher(domEntry);
+                using DirectoryEntry rootEntry = domEntry;
+                using DirectorySearcher Query = new DirectorySearcher(domEntry);
 
                 // The computer name is escaped, so characters such as '*' or ')' match literally.
                 // A name like "pc*" therefore finds only a computer named exactly that.
                 Query.Filter = "(&(objectCategory=computer)(Name=" + EscapeFilterValue(ComputerName) + "))";
                 Query.SearchScope = SearchScope.Subtree;
 
-                SearchResultCollection Response = Query.FindAll();
+                using SearchResultCollection Response = Query.FindAll();
 
                 // When no computer matches, indexing the empty collection throws, and the catch
                 // below wraps that exception. When several match, only the first is used.
                 SearchResult SR = Response[0];
-                DirectoryEntry SingleHostInfo = SR.GetDirectoryEntry();
+                using DirectoryEntry SingleHostInfo = SR.GetDirectoryEntry();
 
                 if (SingleHostInfo.Properties.Contains(PropertyName))
                 {
                     // Only the first value is returned, even when the attribute holds several. The
-                    // presence check runs on the bound entry, but the value is read from the
-                    // search result.
-                    return SR.Properties[PropertyName][0].ToString();
+                    // value is read from the bound entry, the same one that the presence check asks.
+                    return SingleHostInfo.Properties[PropertyName][0].ToString();
                 }
                 else
                 {
@@ -184,13 +184,14 @@ namespace ADQueryLib
                     domEntry = new DirectoryEntry("LDAP://" + DomainName);
                 }
 
-                DirectorySearcher Query = new DirectorySearcher(domEntry);
+                using DirectoryEntry rootEntry = domEntry;
+                using DirectorySearcher Query = new DirectorySearcher(domEntry);
 
                 // This query sets no SearchScope, unlike the other methods here, so it relies on
                 // the searcher's default scope.
                 Query.Filter = "(&(objectCategory=computer)(Name=" + EscapeFilterValue(ComputerName) + "))";
 
-                SearchResultCollection Response = Query.FindAll();
+                using SearchResultCollection Response = Query.FindAll();
 
                 SearchResult SR = Response[0];
 
@@ -263,15 +264,16 @@ namespace ADQueryLib
                     domEntry = new DirectoryEntry("LDAP://" + DomainName);
                 }
 
-                DirectorySearcher Query = new DirectorySearcher(domEntry);
+                using DirectoryEntry rootEntry = domEntry;
+                using DirectorySearcher Query = new DirectorySearcher(domEntry);
 
                 Query.Filter = "(&(objectCategory=computer)(Name=" + EscapeFilterValue(ComputerName) + "))";
                 Query.SearchScope = SearchScope.Subtree;
 
-                SearchResultCollection Response = Query.FindAll();
+                using SearchResultCollection Response = Query.FindAll();
 
                 SearchResult SR = Response[0];
-                DirectoryEntry SingleHostInfo = SR.GetDirectoryEntry();
+                using DirectoryEntry SingleHostInfo = SR.GetDirectoryEntry();
 
                 if (SingleHostInfo.Properties.Contains(PropertyName))
                 {
@@ -337,12 +339,13 @@ namespace ADQueryLib
                     domEntry = new DirectoryEntry("LDAP://" + DomainName);
                 }
 
-                DirectorySearcher Query = new DirectorySearcher(domEntry);
+                using DirectoryEntry rootEntry = domEntry;
+                using DirectorySearcher Query = new DirectorySearcher(domEntry);
 
                 Query.Filter = "(&(objectCategory=computer)(Name=" + EscapeFilterValue(ComputerName) + "))";
                 Query.SearchScope = SearchScope.Subtree;
 
-                SearchResultCollection Response = Query.FindAll();
+                using SearchResultCollection Response = Query.FindAll();
 
                 SearchResult SR = Response[0];
 
@@ -418,15 +421,16 @@ namespace ADQueryLib
                     domEntry = new DirectoryEntry("LDAP://" + DomainName);
                 }
 
-                DirectorySearcher Query = new DirectorySearcher(domEntry);
+                using DirectoryEntry rootEntry = domEntry;
+                using DirectorySearcher Query = new DirectorySearcher(domEntry);
 
                 Query.Filter = "(&(objectCategory=computer)(Name=" + EscapeFilterValue(ComputerName) + "))";
                 Query.SearchScope = SearchScope.Subtree;
 
-                SearchResultCollection Response = Query.FindAll();
+                using SearchResultCollection Response = Query.FindAll();
 
                 SearchResult SR = Response[0];
-                DirectoryEntry SingleHostInfo = SR.GetDirectoryEntry();
+                using DirectoryEntry SingleHostInfo = SR.GetDirectoryEntry();
                 
                 if (SingleHostInfo.Properties.Contains(PropertyName))
                 {
@@ -498,15 +502,16 @@ namespace ADQueryLib
                     domEntry = new DirectoryEntry("LDAP://" + DomainName);
                 }
 
-                DirectorySearcher Query = new DirectorySearcher(domEntry);
+                using DirectoryEntry rootEntry = domEntry;
+                using DirectorySearcher Query = new DirectorySearcher(domEntry);
 
                 Query.Filter = "(&(objectCategory=computer)(Name=" + EscapeFilterValue(ComputerName) + "))";
                 Query.SearchScope = SearchScope.Subtree;
 
-                SearchResultCollection Response = Query.FindAll();
+                using SearchResultCollection Response = Query.FindAll();
 
                 SearchResult SR = Response[0];
-                DirectoryEntry SingleHostInfo = SR.GetDirectoryEntry();
+                using DirectoryEntry SingleHostInfo = SR.GetDirectoryEntry();
 
                 try
                 {
@@ -580,15 +585,16 @@ namespace ADQueryLib
                     domEntry = new DirectoryEntry("LDAP://" + DomainName);
                 }
 
-                DirectorySearcher Query = new DirectorySearcher(domEntry);
+                using DirectoryEntry rootEntry = domEntry;
+                using DirectorySearcher Query = new DirectorySearcher(domEntry);
 
                 Query.Filter = "(&(objectCategory=computer)(Name=" + EscapeFilterValue(ComputerName) + "))";
                 Query.SearchScope = SearchScope.Subtree;
 
-                SearchResultCollection Response = Query.FindAll();
+                using SearchResultCollection Response = Query.FindAll();
 
                 SearchResult SR = Response[0];
-                DirectoryEntry SingleHostInfo = SR.GetDirectoryEntry();
+                using DirectoryEntry SingleHostInfo = SR.GetDirectoryEntry();
 
                 try
                 {
@@ -652,22 +658,23 @@ namespace ADQueryLib
                     domEntry = new DirectoryEntry("LDAP://" + DomainName);
                 }
 
-                DirectorySearcher Query = new DirectorySearcher(domEntry);
+                using DirectoryEntry rootEntry = domEntry;
+                using DirectorySearcher Query = new DirectorySearcher(domEntry);
 
                 Query.Filter = "(&(objectCategory=computer)(Name=" + EscapeFilterValue(ComputerName) + "))";
                 Query.SearchScope = SearchScope.Subtree;
 
-                SearchResultCollection Response = Query.FindAll();
+                using SearchResultCollection Response = Query.FindAll();
 
                 SearchResult SR = Response[0];
-                DirectoryEntry SingleHostInfo = SR.GetDirectoryEntry();
+                using DirectoryEntry SingleHostInfo = SR.GetDirectoryEntry();
 
                 try
                 {
-                    // Values are split on '|', so no single value can itself hold a '|'. A
-                    // trailing '|', as GetMultiValuedStringProperty produces, yields a last value
-                    // that is an empty string.
-                    object[] Values = Value.Split(new Char[] {'|'});
+                    // Values are split on '|', so no single value can itself hold a '|'. Empty
+                    // pieces are dropped, so the trailing '|' that GetMultiValuedStringProperty
+                    // produces adds no value, and "" clears the attribute.
+                    object[] Values = Value.Split(new Char[] {'|'}, StringSplitOptions.RemoveEmptyEntries);
 
                     // Clearing before AddRange replaces the whole attribute rather than appending
                     // to the values already stored.
@@ -729,15 +736,16 @@ namespace ADQueryLib
                     domEntry = new DirectoryEntry("LDAP://" + DomainName);
                 }
 
-                DirectorySearcher Query = new DirectorySearcher(domEntry);
+                using DirectoryEntry rootEntry = domEntry;
+                using DirectorySearcher Query = new DirectorySearcher(domEntry);
 
                 Query.Filter = "(&(objectCategory=computer)(Name=" + EscapeFilterValue(ComputerName) + "))";
                 Query.SearchScope = SearchScope.Subtree;
 
-                SearchResultCollection Response = Query.FindAll();
+                using SearchResultCollection Response = Query.FindAll();
 
                 SearchResult SR = Response[0];
-                DirectoryEntry SingleHostInfo = SR.GetDirectoryEntry();
+                using DirectoryEntry SingleHostInfo = SR.GetDirectoryEntry();
 
                 try
                 {

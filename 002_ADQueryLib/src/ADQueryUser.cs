@@ -72,20 +72,21 @@ namespace ADQueryLib
 				{
 					ADEntry=new DirectoryEntry("LDAP://" + DomainName);
 				}
-				DirectorySearcher Searcher=new DirectorySearcher(ADEntry);
+				using DirectoryEntry RootEntry=ADEntry;
+				using DirectorySearcher Searcher=new DirectorySearcher(ADEntry);
 				Searcher.Filter="(&(objectClass=user)(sAMAccountName=" + EscapeFilterValue(ADUserName) + "))";
 				Searcher.SearchScope=SearchScope.Subtree;
-				SearchResultCollection Result=Searcher.FindAll();
+				using SearchResultCollection Result=Searcher.FindAll();
 				// Indexing the first result throws when no account matches. The outer catch then
 				// reports the failure with this method's name. When several accounts match, only
 				// the first is used.
 				SearchResult SearchEntry=Result[0];
-				DirectoryEntry PersonEntry=SearchEntry.GetDirectoryEntry();
+				using DirectoryEntry PersonEntry=SearchEntry.GetDirectoryEntry();
 				// A missing attribute gives "" rather than an exception, so callers cannot tell an
 				// absent attribute from an empty one.
 				if(PersonEntry.Properties.Contains(PropertyName))
 				{
-					return SearchEntry.Properties[PropertyName][0].ToString();
+					return PersonEntry.Properties[PropertyName][0].ToString();
 				}
 				else
 				{
@@ -148,9 +149,10 @@ namespace ADQueryLib
 				{
 					ADEntry=new DirectoryEntry("LDAP://" + DomainName);
 				}
-				DirectorySearcher Searcher=new DirectorySearcher(ADEntry);
+				using DirectoryEntry RootEntry=ADEntry;
+				using DirectorySearcher Searcher=new DirectorySearcher(ADEntry);
 				Searcher.Filter="(&(objectClass=user)(sAMAccountName=" + EscapeFilterValue(ADUserName) + "))";
-				SearchResultCollection Result=Searcher.FindAll();
+				using SearchResultCollection Result=Searcher.FindAll();
 				SearchResult SearchEntry=Result[0];
 				ResultPropertyCollection ReturnBag;
 				ReturnBag = SearchEntry.Properties;
@@ -211,12 +213,13 @@ namespace ADQueryLib
 				{
 					ADEntry=new DirectoryEntry("LDAP://" + DomainName);
 				}
-				DirectorySearcher Searcher=new DirectorySearcher(ADEntry);
+				using DirectoryEntry RootEntry=ADEntry;
+				using DirectorySearcher Searcher=new DirectorySearcher(ADEntry);
 				Searcher.Filter="(&(objectClass=user)(sAMAccountName=" + EscapeFilterValue(ADUserName) + "))";
 				Searcher.SearchScope=SearchScope.Subtree;
-				SearchResultCollection Result=Searcher.FindAll();
+				using SearchResultCollection Result=Searcher.FindAll();
 				SearchResult SearchEntry=Result[0];
-				DirectoryEntry PersonEntry=SearchEntry.GetDirectoryEntry();
+				using DirectoryEntry PersonEntry=SearchEntry.GetDirectoryEntry();
 				if(PersonEntry.Properties.Contains(PropertyName))
 				{
 					// The stored value is cast directly to byte[]. An attribute that is not
@@ -273,10 +276,11 @@ namespace ADQueryLib
 				{
 					ADEntry=new DirectoryEntry("LDAP://" + DomainName);
 				}
-				DirectorySearcher Searcher=new DirectorySearcher(ADEntry);
+				using DirectoryEntry RootEntry=ADEntry;
+				using DirectorySearcher Searcher=new DirectorySearcher(ADEntry);
 				Searcher.Filter="(&(objectClass=user)(sAMAccountName=" + EscapeFilterValue(ADUserName) + "))";
 				Searcher.SearchScope=SearchScope.Subtree;
-				SearchResultCollection Result=Searcher.FindAll();
+				using SearchResultCollection Result=Searcher.FindAll();
 				SearchResult SearchEntry=Result[0];
 				string ReturnValues = "";
 				if(SearchEntry.Properties.Contains(PropertyName))
@@ -336,12 +340,13 @@ namespace ADQueryLib
 				{
 					ADEntry=new DirectoryEntry("LDAP://" + DomainName);
 				}
-				DirectorySearcher Searcher=new DirectorySearcher(ADEntry);
+				using DirectoryEntry RootEntry=ADEntry;
+				using DirectorySearcher Searcher=new DirectorySearcher(ADEntry);
 				Searcher.Filter="(&(objectClass=user)(sAMAccountName=" + EscapeFilterValue(ADUserName) + "))";
 				Searcher.SearchScope=SearchScope.Subtree;
-				SearchResultCollection Result=Searcher.FindAll();
+				using SearchResultCollection Result=Searcher.FindAll();
 				SearchResult SearchEntry=Result[0];
-				DirectoryEntry PersonEntry=SearchEntry.GetDirectoryEntry();
+				using DirectoryEntry PersonEntry=SearchEntry.GetDirectoryEntry();
 				// A missing attribute gives 0, which is the same result as a stored zero.
 				if(PersonEntry.Properties.Contains(PropertyName))
 				{
@@ -402,12 +407,13 @@ namespace ADQueryLib
 				{
 					ADEntry=new DirectoryEntry("LDAP://" + DomainName);
 				}
-				DirectorySearcher Searcher=new DirectorySearcher(ADEntry);
+				using DirectoryEntry RootEntry=ADEntry;
+				using DirectorySearcher Searcher=new DirectorySearcher(ADEntry);
 				Searcher.Filter="(&(objectClass=user)(sAMAccountName=" + EscapeFilterValue(ADUserName) + "))";
 				Searcher.SearchScope=SearchScope.Subtree;
-				SearchResultCollection Result=Searcher.FindAll();
+				using SearchResultCollection Result=Searcher.FindAll();
 				SearchResult SearchEntry=Result[0];
-				DirectoryEntry PersonEntry=SearchEntry.GetDirectoryEntry();
+				using DirectoryEntry PersonEntry=SearchEntry.GetDirectoryEntry();
 				try 
 				{
 					// Only the first value is replaced when the attribute already has values, so
@@ -474,12 +480,13 @@ namespace ADQueryLib
 				{
 					ADEntry=new DirectoryEntry("LDAP://" + DomainName);
 				}
-				DirectorySearcher Searcher=new DirectorySearcher(ADEntry);
+				using DirectoryEntry RootEntry=ADEntry;
+				using DirectorySearcher Searcher=new DirectorySearcher(ADEntry);
 				Searcher.Filter="(&(objectClass=user)(sAMAccountName=" + EscapeFilterValue(ADUserName) + "))";
 				Searcher.SearchScope=SearchScope.Subtree;
-				SearchResultCollection Result=Searcher.FindAll();
+				using SearchResultCollection Result=Searcher.FindAll();
 				SearchResult SearchEntry=Result[0];
-				DirectoryEntry PersonEntry=SearchEntry.GetDirectoryEntry();
+				using DirectoryEntry PersonEntry=SearchEntry.GetDirectoryEntry();
 				try 
 				{
 					// The attribute is cleared before the add, so the array becomes its only value
@@ -535,17 +542,19 @@ namespace ADQueryLib
 				{
 					ADEntry=new DirectoryEntry("LDAP://" + DomainName);
 				}
-				DirectorySearcher Searcher=new DirectorySearcher(ADEntry);
+				using DirectoryEntry RootEntry=ADEntry;
+				using DirectorySearcher Searcher=new DirectorySearcher(ADEntry);
 				Searcher.Filter="(&(objectClass=user)(sAMAccountName=" + EscapeFilterValue(ADUserName) + "))";
 				Searcher.SearchScope=SearchScope.Subtree;
-				SearchResultCollection Result=Searcher.FindAll();
+				using SearchResultCollection Result=Searcher.FindAll();
 				SearchResult SearchEntry=Result[0];
-				DirectoryEntry PersonEntry=SearchEntry.GetDirectoryEntry();
+				using DirectoryEntry PersonEntry=SearchEntry.GetDirectoryEntry();
 				try 
 				{
-					// The input is split on "|", so "a|b" stores two values, a and b. The
-					// attribute is cleared first, so the new list replaces every earlier value.
-					string[] values = Value.Split('|');
+					// The input is split on "|", so "a|b" and "a|b|" store two values, a and b;
+					// empty pieces are dropped. The attribute is cleared first, so the new list
+					// replaces every earlier value.
+					string[] values = Value.Split(new char[] {'|'}, StringSplitOptions.RemoveEmptyEntries);
 					PersonEntry.Properties[PropertyName].Clear();
 					PersonEntry.Properties[PropertyName].AddRange(values);
 					PersonEntry.CommitChanges(); //save the changed attribute
@@ -596,12 +605,13 @@ namespace ADQueryLib
 				{
 					ADEntry=new DirectoryEntry("LDAP://" + DomainName);
 				}
-				DirectorySearcher Searcher=new DirectorySearcher(ADEntry);
+				using DirectoryEntry RootEntry=ADEntry;
+				using DirectorySearcher Searcher=new DirectorySearcher(ADEntry);
 				Searcher.Filter="(&(objectClass=user)(sAMAccountName=" + EscapeFilterValue(ADUserName) + "))";
 				Searcher.SearchScope=SearchScope.Subtree;
-				SearchResultCollection Result=Searcher.FindAll();
+				using SearchResultCollection Result=Searcher.FindAll();
 				SearchResult SearchEntry=Result[0];
-				DirectoryEntry PersonEntry=SearchEntry.GetDirectoryEntry();
+				using DirectoryEntry PersonEntry=SearchEntry.GetDirectoryEntry();
 				try 
 				{
 					// The long is written as a large-integer COM object so the directory receives

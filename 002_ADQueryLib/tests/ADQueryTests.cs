@@ -35,6 +35,9 @@ public class ADQueryUserTests
         Assert.Equal("1|2|3|", ADQueryUser.GetMultiValuedStringProperty("otherTelephone", "bob"));
         Assert.Equal(new byte[] { 1, 2, 3, 250 }, ADQueryUser.GetByteProperty("jpegPhoto", "bob"));
         Assert.Equal(8589934591L, ADQueryUser.GetLargeIntProperty("accountExpires", "bob"));
+        // A list read back, with its trailing separator, is written again as it stands.
+        ADQueryUser.SetMultiValuedStringProperty("otherTelephone", ADQueryUser.GetMultiValuedStringProperty("otherTelephone", "bob"), "bob");
+        Assert.Equal("1|2|3|", ADQueryUser.GetMultiValuedStringProperty("otherTelephone", "bob"));
     }
 
     [Fact]
@@ -81,6 +84,8 @@ public class ADQueryComputerTests
         Assert.Equal(16, ADQueryComputer.GetByteProperty("objectGUID").Length);
         Assert.Contains("Property - dnshostname", ADQueryComputer.GetAllProperties());
         ADQueryComputer.SetMultiValuedStringProperty("servicePrincipalName", "HOST/pc02|HOST/pc02.example.test", "PC02");
+        Assert.Equal("HOST/pc02|HOST/pc02.example.test|", ADQueryComputer.GetMultiValuedStringProperty("servicePrincipalName", "PC02"));
+        ADQueryComputer.SetMultiValuedStringProperty("servicePrincipalName", ADQueryComputer.GetMultiValuedStringProperty("servicePrincipalName", "PC02"), "PC02");
         Assert.Equal("HOST/pc02|HOST/pc02.example.test|", ADQueryComputer.GetMultiValuedStringProperty("servicePrincipalName", "PC02"));
         ADQueryComputer.SetStringProperty("description", "Spare", "PC02");
         Assert.Equal("Spare", ADQueryComputer.GetStringProperty("description", "PC02"));

@@ -61,7 +61,7 @@ namespace LandaLia
           Brush br3 = new LinearGradientBrush(rt, gradient_Down_Up, gradient_Down_Down, LinearGradientMode.Vertical);
           g.FillRectangle(br2, rt);
           g.FillRectangle(br3, rd);
-          g.FillRectangle(new SolidBrush(gradient_Down_Up), rc);
+          using (SolidBrush brush = new SolidBrush(gradient_Down_Up)) g.FillRectangle(brush, rc);
           br3.Dispose();
           br2.Dispose();
         }
@@ -102,11 +102,10 @@ namespace LandaLia
           pg2[0] = new Point(xg / 2, 0);
           pg2[1] = new Point(xg / 2, yg);
           pg2[2] = new Point(xg, yg);
-          // In Up the halves are filled before the outline, so the border stays on top. Down, Left
-          // and Right draw the outline first, and the fills can cover it.
+          // The halves are filled before the outline, so the border stays on top.
           g.FillPolygon(br, pg1);
           g.FillPolygon(br1, pg2);
-          g.DrawPolygon(new Pen(borderColor), pg);
+          using (Pen pen = new Pen(borderColor)) g.DrawPolygon(pen, pg);
           br1.Dispose();
           br.Dispose();
         }
@@ -123,9 +122,9 @@ namespace LandaLia
           pg2[0] = new Point(xg / 2, 0);
           pg2[1] = new Point(xg, 0);
           pg2[2] = new Point(xg / 2, yg);
-          g.DrawPolygon(new Pen(borderColor), pg);
           g.FillPolygon(br2, pg1);
           g.FillPolygon(br3, pg2);
+          using (Pen pen = new Pen(borderColor)) g.DrawPolygon(pen, pg);
           br3.Dispose();
           br2.Dispose();
         }
@@ -145,9 +144,9 @@ namespace LandaLia
           pg2[0] = new Point(0, yg / 2);
           pg2[1] = new Point(xg, yg / 2);
           pg2[2] = new Point(xg, yg);
-          g.DrawPolygon(new Pen(borderColor), pg);
           g.FillPolygon(br, pg1);
           g.FillPolygon(br1, pg2);
+          using (Pen pen = new Pen(borderColor)) g.DrawPolygon(pen, pg);
           br1.Dispose();
           br.Dispose();
         }
@@ -166,16 +165,15 @@ namespace LandaLia
 
           pg2[0] = new Point(0, yg);
           pg2[1] = new Point(xg, yg / 2);
-          // This vertex is at x = 2 rather than 0, so the lower half of the Right arrow does not
-          // reach the left edge the way the upper half does.
-          pg2[2] = new Point(2, yg / 2);
-          g.DrawPolygon(new Pen(borderColor), pg);
+          pg2[2] = new Point(0, yg / 2);
           g.FillPolygon(br, pg1);
           g.FillPolygon(br1, pg2);
+          using (Pen pen = new Pen(borderColor)) g.DrawPolygon(pen, pg);
           br1.Dispose();
           br.Dispose();
         }
       }
+      base.OnPaint(e);
     }
 
         /// <summary>

@@ -95,7 +95,7 @@ namespace LandaLia
                     for (int i = 0; i < ds.Tables[0].Rows.Count; i++)
                     {
                         ListViewItem item = new ListViewItem();
-                        item.Text = ds.Tables[0].Rows[i][1].ToString();
+                        item.Text = ds.Tables[0].Rows[i][0].ToString();
                         this.Items.Add(item);
                     }
                 }

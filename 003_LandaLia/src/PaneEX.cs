@@ -25,7 +25,7 @@ namespace LandaLia
             Graphics g = e.Graphics;
 
             g.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias;
-            System.Drawing.Drawing2D.GraphicsPath p = new System.Drawing.Drawing2D.GraphicsPath();
+            using System.Drawing.Drawing2D.GraphicsPath p = new System.Drawing.Drawing2D.GraphicsPath();
 
             int x = 0;
             int y = 0;
@@ -47,7 +47,7 @@ namespace LandaLia
                 // Shadow bits
                 Brush gs = System.Drawing.Brushes.Gray;
 
-                System.Drawing.Drawing2D.GraphicsPath p1 = new System.Drawing.Drawing2D.GraphicsPath();
+                using System.Drawing.Drawing2D.GraphicsPath p1 = new System.Drawing.Drawing2D.GraphicsPath();
 
                 p1.AddArc(x + padding, y + padding, cornerDiameter, cornerDiameter, 180, 90);
                 p1.AddArc(w + padding, y + padding, cornerDiameter , cornerDiameter , 270, 90);

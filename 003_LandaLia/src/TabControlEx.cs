@@ -49,7 +49,7 @@ namespace LandaLia
             this.pictureBox2.Location = new System.Drawing.Point(2, 2);
             this.pictureBox2.Name = "pictureBox";
             this.pictureBox2.Size = new System.Drawing.Size(30, 30);
-            this.pictureBox.SizeMode = PictureBoxSizeMode.AutoSize;
+            this.pictureBox2.SizeMode = PictureBoxSizeMode.AutoSize;
             this.pictureBox2.BackColor = Color.Transparent;
 
             Controls.Add(this.pictureBox);
@@ -80,7 +80,7 @@ namespace LandaLia
                 // The top picture area is painted black behind pictureBox.
                 e.Graphics.FillRectangle(Brushes.Black, new Rectangle(new Point(0, 0), this.pictureBox.Size));
             }
-            if (pictureBox2.Image != null)
+            if (showLogo && pictureBox2.Image != null)
             {
                 e.Graphics.DrawImage(pictureBox2.Image, this.LogoPictureboxLocation);
             }
@@ -95,8 +95,7 @@ namespace LandaLia
         private void BringAllToFront()
         {
             // Raises every panel, then panel 0 last so it ends up on top; tab 0 is marked selected
-            // and others cleared. Each panel needs a tab with the same ID, or getTabByID returns
-            // null here.
+            // and others cleared. A panel without a tab of the same ID is only raised.
             kPanel kpan;
             kPanel ktemp = null;
 
@@ -114,6 +113,7 @@ namespace LandaLia
                     kpan.BringToFront();
 
                     kTabButton ktab = getTabByID(kpan.ID);
+                    if (ktab == null) continue;
 
                     if (ktab.ID == 0)
                     {
@@ -226,7 +226,7 @@ namespace LandaLia
         {
             get
             {
-                return label1.Size;
+                return label1.MaximumSize;
             }
             set
             {

@@ -83,6 +83,8 @@ namespace LandaLia
       {
         kButtonRight.Dock = DockStyle.Right;
         kButtonRight.ArrowStyle = ArrowDisplayStyle.Right;
+        // Back from bottom docking the arrow button still has the combo's full width.
+        kButtonRight.Width = 22;
         kButtonRight.ShowCornerFeatherBottomRight = ShowCornerFeatherBottomRight;
         kButtonRight.ShowCornerFeatherBottomLeft = false;
         kButtonRight.ShowCornerFeatherTopRight = ShowCornerFeatherTopRight;

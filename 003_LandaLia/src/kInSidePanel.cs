@@ -86,7 +86,7 @@ namespace LandaLia
         /// Corner Feather - Distance of the bevel at the corners of the panel
         /// </summary>
 
-        [DefaultValue(5)]
+        [DefaultValue(2)]
         [Description("briderex specific attributes"),
          Category("briderex")]
         public int CornerFeather
@@ -191,23 +191,23 @@ namespace LandaLia
         {
             //fill the textPanel
 
-            e.Graphics.FillPolygon(new SolidBrush(_TextPanelBackColor), pointsTextBox(this.Width - 1, this.Height - 1));
+            using (SolidBrush brush = new SolidBrush(_TextPanelBackColor)) e.Graphics.FillPolygon(brush, pointsTextBox(this.Width - 1, this.Height - 1));
 
             //Make the Text
 
-            e.Graphics.DrawString(_Text, this.Font, new SolidBrush(this.ForeColor), textLocation(e.Graphics.MeasureString(_Text, this.Font)));
+            using (SolidBrush brush = new SolidBrush(this.ForeColor)) e.Graphics.DrawString(_Text, this.Font, brush, textLocation(e.Graphics.MeasureString(_Text, this.Font)));
 
             // While hovered, a full inner outline one pixel inside the border is drawn; otherwise
             // only the left and top inner highlight down to the caption strip is drawn.
             if (MouseOver)
             {
-                e.Graphics.DrawPolygon(new Pen(_InnerBorderColor), pointsBorder(this.Width - 1, this.Height - 1, 1));
-                e.Graphics.DrawPolygon(new Pen(_BorderColor), pointsBorder(this.Width - 1, this.Height - 1, 0));
+                using (Pen pen = new Pen(_InnerBorderColor)) e.Graphics.DrawPolygon(pen, pointsBorder(this.Width - 1, this.Height - 1, 1));
+                using (Pen pen = new Pen(_BorderColor)) e.Graphics.DrawPolygon(pen, pointsBorder(this.Width - 1, this.Height - 1, 0));
             }
             else
             {
-                e.Graphics.DrawLines(new Pen(_InnerBorderColor), pointsInnerBorder(this.Width - 1, this.Height - 1));
-                e.Graphics.DrawPolygon(new Pen(_BorderColor), pointsBorder(this.Width - 1, this.Height - 1, 0));
+                using (Pen pen = new Pen(_InnerBorderColor)) e.Graphics.DrawLines(pen, pointsInnerBorder(this.Width - 1, this.Height - 1));
+                using (Pen pen = new Pen(_BorderColor)) e.Graphics.DrawPolygon(pen, pointsBorder(this.Width - 1, this.Height - 1, 0));
             }
 
             if (_ShowAnchor)
@@ -231,13 +231,8 @@ namespace LandaLia
 
         void lAnchor_OnClick(object sender, EventArgs e)
         {
-            try
-            {
-                // With no AnchorClick subscriber the delegate is null; the empty catch swallows
-                // that exception and any thrown by a handler.
-                _AnchorClick(sender, e);
-            }
-            catch { }
+            // With no AnchorClick subscriber the delegate is null and nothing is called.
+            if (_AnchorClick != null) _AnchorClick(sender, e);
         }
 
         public PointF textLocation(SizeF sizeofString)

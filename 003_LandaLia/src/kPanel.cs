@@ -58,20 +58,21 @@ namespace LandaLia
             }
 
             // Saved state used by the timer when the glow fades out.
-            graphicsState = this.CreateGraphics().Save(); 
+            using (Graphics gr = this.CreateGraphics()) graphicsState = gr.Save(); 
         }
 
 
         protected override void OnPaint(PaintEventArgs e)
         {
             // The upper band covers the top _GradientShare of the height. With Height 100 and
-            // share 0.2 it spans y from 0 to 20.
-            LinearGradientBrush GradientUpper = new LinearGradientBrush(new RectangleF(0f, 0f, Width, (_GradientShare * Height)),
+            // share 0.2 it spans y from 0 to 20. Its brush is at least one pixel high, since a
+            // brush on an empty rectangle throws.
+            using LinearGradientBrush GradientUpper = new LinearGradientBrush(new RectangleF(0f, 0f, Width, Math.Max(1f, _GradientShare * Height)),
                 _GradientUpperColorStart, _GradientUpperColorEnd, _GradientUpperAppearence);
             
             // The lower band starts one pixel above the split and is one pixel taller, so the two
             // fills overlap at the seam and leave no gap between them.
-            LinearGradientBrush GradientLower = new LinearGradientBrush(new RectangleF(0f, (_GradientShare * Height) - 1, Width,
+            using LinearGradientBrush GradientLower = new LinearGradientBrush(new RectangleF(0f, (_GradientShare * Height) - 1, Width,
                 (1f - _GradientShare) * Height + 1), _GradientLowerColorStart, _GradientLowerColorEnd, _GradientLowerAppearence);
 
             e.Graphics.FillPolygon(GradientUpper, pointsGradientUpper(Width - 1, Height - 1));
@@ -81,11 +82,11 @@ namespace LandaLia
             // edges, and without one it is a closed polygon.
             if (_ShowButton)
             {
-                e.Graphics.DrawLines(new Pen(_BorderColor), pointsBorder(Width - 1, Height - 1, _ShowButton, _ButtonLeft, _ButtonRight));
+                using (Pen pen = new Pen(_BorderColor)) e.Graphics.DrawLines(pen, pointsBorder(Width - 1, Height - 1, _ShowButton, _ButtonLeft, _ButtonRight));
             }
             else
             {
-                e.Graphics.DrawPolygon(new Pen(_BorderColor), pointsBorder(Width - 1, Height - 1, _ShowButton, _ButtonLeft, _ButtonRight));
+                using (Pen pen = new Pen(_BorderColor)) e.Graphics.DrawPolygon(pen, pointsBorder(Width - 1, Height - 1, _ShowButton, _ButtonLeft, _ButtonRight));
             }
         }
 
@@ -381,12 +382,12 @@ namespace LandaLia
         /// </summary>
         private void timer1_Tick(object sender, EventArgs e)
         {
-            Graphics gr = this.CreateGraphics(); 
+            using Graphics gr = this.CreateGraphics(); 
             if (mouseHover)
             {
                 // On hover each 70 ms tick paints white at the current alpha and then adds 10. The
                 // ticks paint alpha 10, 20 and 30, and the timer stops once the value passes 30.
-                SolidBrush backgroundLight = new SolidBrush(Color.FromArgb(lightWith, 255, 255, 255));
+                using SolidBrush backgroundLight = new SolidBrush(Color.FromArgb(lightWith, 255, 255, 255));
                 gr.FillRectangle(backgroundLight, gr.ClipBounds); 
                 lightWith += 10;
 
@@ -404,7 +405,7 @@ namespace LandaLia
                     gr.Restore(graphicsState);
                     this.Refresh();
                     
-                    SolidBrush backgroundLight = new SolidBrush(Color.FromArgb(lightWith, 255, 255, 255));
+                    using SolidBrush backgroundLight = new SolidBrush(Color.FromArgb(lightWith, 255, 255, 255));
                     gr.FillRectangle(backgroundLight, gr.ClipBounds);
                 }
             }

@@ -287,59 +287,59 @@ namespace LandaLia
 			if(selected == true)
 			{
 
-				LinearGradientBrush br = new LinearGradientBrush(new Rectangle(0,0,Width,Height),
+				using LinearGradientBrush br = new LinearGradientBrush(new Rectangle(0,0,Width,Height),
 					_BackgroundColorStart,_BackgroundColorEnd,LinearGradientMode.Vertical);											
 				// The order matters. The background is filled first, then the inner line at inset
 				// 1, then the outer line at inset 0, so each stroke lies on top of the fill.
 				e.Graphics.FillPolygon(br,pointsBorderSelected(Width-1,Height-1,1,true));
-     			e.Graphics.DrawLines(new Pen(_BorderColorInner),pointsBorderSelected(Width-1,Height-1,1,true));
-				e.Graphics.DrawLines(new Pen(_BorderColorOuter),pointsBorderSelected(Width-1,Height-1,0,true));
+     			using (Pen pen = new Pen(_BorderColorInner)) e.Graphics.DrawLines(pen,pointsBorderSelected(Width-1,Height-1,1,true));
+				using (Pen pen = new Pen(_BorderColorOuter)) e.Graphics.DrawLines(pen,pointsBorderSelected(Width-1,Height-1,0,true));
 
 				if(mouseOver)
 				{
 					// On hover the outer outline is redrawn in the hover color, replacing the
 					// normal outer border just drawn.
-					e.Graphics.DrawLines(new Pen(_HoverBorderColorStart),pointsBorderSelected(Width-1,Height-1,0,true));
+					using (Pen pen = new Pen(_HoverBorderColorStart)) e.Graphics.DrawLines(pen,pointsBorderSelected(Width-1,Height-1,0,true));
 
 					// This is a one-pixel-wide gradient rectangle spanning the height between the
 					// corners. All vertical hover strips share it, so their gradients line up top
 					// to bottom.
 					RectangleF rct = new RectangleF(_CornerFeather,_CornerFeather,1,Height - _CornerFeather - _CornerFeather);
-					LinearGradientBrush br3 = new LinearGradientBrush(rct,_HoverBorderColorStart,_HoverBorderColorEnd,LinearGradientMode.Vertical);																
+					using LinearGradientBrush br3 = new LinearGradientBrush(rct,_HoverBorderColorStart,_HoverBorderColorEnd,LinearGradientMode.Vertical);																
 					// The four strips at distances 0, 1, -1 and -2 are stacked side by side, each
 					// one pixel wide, to form a graded hover edge.
 					e.Graphics.FillPolygon(br3,pointsVerticalLeftBorder(Width,Height,0));
 
 
-                    LinearGradientBrush br3a = new LinearGradientBrush(rct,_HoverInsideColorStart,_HoverInsideColorEnd,LinearGradientMode.Vertical);																
+                    using LinearGradientBrush br3a = new LinearGradientBrush(rct,_HoverInsideColorStart,_HoverInsideColorEnd,LinearGradientMode.Vertical);																
 					e.Graphics.FillPolygon(br3a,pointsVerticalLeftBorder(Width,Height,1));
 
 
-					LinearGradientBrush br4 = new LinearGradientBrush(rct,_HoverOutsideColorStart1,_HoverOutsideColorEnd1,LinearGradientMode.Vertical);																
+					using LinearGradientBrush br4 = new LinearGradientBrush(rct,_HoverOutsideColorStart1,_HoverOutsideColorEnd1,LinearGradientMode.Vertical);																
 					e.Graphics.FillPolygon(br4,pointsVerticalLeftBorder(Width,Height,-1));
-                    LinearGradientBrush br5 = new LinearGradientBrush(rct,_HoverOutsideColorStart2,_HoverOutsideColorEnd2,LinearGradientMode.Vertical);																
+                    using LinearGradientBrush br5 = new LinearGradientBrush(rct,_HoverOutsideColorStart2,_HoverOutsideColorEnd2,LinearGradientMode.Vertical);																
 					e.Graphics.FillPolygon(br5,pointsVerticalLeftBorder(Width,Height,-2));
                     
 
 
-					LinearGradientBrush br3b = new LinearGradientBrush(rct,_HoverBorderColorStart,_HoverBorderColorEnd,LinearGradientMode.Vertical);																
+					using LinearGradientBrush br3b = new LinearGradientBrush(rct,_HoverBorderColorStart,_HoverBorderColorEnd,LinearGradientMode.Vertical);																
 					e.Graphics.FillPolygon(br3b,pointsVerticalRightBorder(Width,Height,0));
 
-					LinearGradientBrush br3c = new LinearGradientBrush(rct,_HoverInsideColorStart,_HoverInsideColorEnd,LinearGradientMode.Vertical);																
+					using LinearGradientBrush br3c = new LinearGradientBrush(rct,_HoverInsideColorStart,_HoverInsideColorEnd,LinearGradientMode.Vertical);																
 					e.Graphics.FillPolygon(br3c,pointsVerticalRightBorder(Width,Height,1));
 
 
-					LinearGradientBrush br4b = new LinearGradientBrush(rct,_HoverOutsideColorStart1,_HoverOutsideColorEnd1,LinearGradientMode.Vertical);																
+					using LinearGradientBrush br4b = new LinearGradientBrush(rct,_HoverOutsideColorStart1,_HoverOutsideColorEnd1,LinearGradientMode.Vertical);																
 					e.Graphics.FillPolygon(br4b,pointsVerticalRightBorder(Width,Height,-1));
 
-					LinearGradientBrush br5b = new LinearGradientBrush(rct,_HoverOutsideColorStart2,_HoverOutsideColorEnd2,LinearGradientMode.Vertical);																
+					using LinearGradientBrush br5b = new LinearGradientBrush(rct,_HoverOutsideColorStart2,_HoverOutsideColorEnd2,LinearGradientMode.Vertical);																
 					e.Graphics.FillPolygon(br5b,pointsVerticalRightBorder(Width,Height,-2));
 
 
                     // The top highlight is a single flat color, because start and end are both
                     // HoverInsideColorTop. It is painted as two one-pixel bands at insets 1 and 2.
                     RectangleF rct1 = new RectangleF(_CornerFeather,_CornerFeather,Width - _CornerFeather - _CornerFeather,1);
-					LinearGradientBrush br1 = new LinearGradientBrush(rct1,_HoverInsideColorTop, _HoverInsideColorTop, LinearGradientMode.Vertical);																
+					using LinearGradientBrush br1 = new LinearGradientBrush(rct1,_HoverInsideColorTop, _HoverInsideColorTop, LinearGradientMode.Vertical);																
 
 
 					e.Graphics.FillPolygon(br1,pointsHorizontalBorder(Width,Height,1));
@@ -347,7 +347,7 @@ namespace LandaLia
 				}
 
 				e.Graphics.DrawImage(bmp,pictureLocation());
-				e.Graphics.DrawString(_Text , Font, new SolidBrush(ForeColor),textLocation(sizeOfTheString));
+				using (SolidBrush brush = new SolidBrush(ForeColor)) e.Graphics.DrawString(_Text , Font, brush,textLocation(sizeOfTheString));
 			}
 			else
 			{
@@ -367,11 +367,11 @@ namespace LandaLia
 					
    				    // The hover outline of an unselected tab uses the non-flared shape, so it
    				    // stays closed at the bottom corners.
-   				    e.Graphics.DrawLines(new Pen(_BorderColorInner),pointsBorderSelected(Width-1,Height-1,1,false));
-					e.Graphics.DrawLines(new Pen(_BorderColorOuter),pointsBorderSelected(Width-1,Height-1,0,false));
+   				    using (Pen pen = new Pen(_BorderColorInner)) e.Graphics.DrawLines(pen,pointsBorderSelected(Width-1,Height-1,1,false));
+					using (Pen pen = new Pen(_BorderColorOuter)) e.Graphics.DrawLines(pen,pointsBorderSelected(Width-1,Height-1,0,false));
 				}
 				e.Graphics.DrawImage(bmp,pictureLocation());
-				e.Graphics.DrawString(_Text , Font, new SolidBrush(ForeColor),textLocation(sizeOfTheString));
+				using (SolidBrush brush = new SolidBrush(ForeColor)) e.Graphics.DrawString(_Text , Font, brush,textLocation(sizeOfTheString));
 			}
 
 		}
@@ -405,8 +405,11 @@ namespace LandaLia
 			{
 				bmp = value;
 
-				// Changing the image changes this tab's width on the next layout, so later tabs in
-				// a TabControlEx are shifted to stay adjacent.
+				// Changing the image changes this tab's width, set here with the formula of
+				// OnPaint, so later tabs in a TabControlEx are shifted to stay adjacent.
+				SizeF sizeOfTheString;
+				using (Graphics g = CreateGraphics()) sizeOfTheString = g.MeasureString(_Text,Font);
+				Width = (int)(textLocation(sizeOfTheString).X + sizeOfTheString.Width + 15);
 				TabControlEx tabEx = Parent as TabControlEx;
 				if(tabEx != null)
 					rearrangeTabs(tabEx,id,Location.X,Width);
@@ -434,7 +437,7 @@ namespace LandaLia
 		private void PaintStyle1(PaintEventArgs e)
 		{
 			//stanga sus
-			LinearGradientBrush br1 =  new LinearGradientBrush(new RectangleF(0,0,Width/2,Height/2),
+			using LinearGradientBrush br1 =  new LinearGradientBrush(new RectangleF(0,0,Width/2,Height/2),
 				_HoverInsideColorTop,_BackgroundColorEnd,LinearGradientMode.ForwardDiagonal);
 			bool useFeather = true;
 			if(_CornerFeather < 4)
@@ -465,7 +468,7 @@ namespace LandaLia
 
 
 			//stanga jos
-			LinearGradientBrush br2 =  new LinearGradientBrush(new RectangleF(0,Height/2,Width/2,Height/2),
+			using LinearGradientBrush br2 =  new LinearGradientBrush(new RectangleF(0,Height/2,Width/2,Height/2),
 				_BackgroundColorEnd,_HoverInsideColorTop,LinearGradientMode.BackwardDiagonal);
 			PointF[] pp = new PointF[4];
 			pp[0] = new PointF(_CornerFeather,Height/2);
@@ -476,7 +479,7 @@ namespace LandaLia
 			e.Graphics.FillPolygon(br2,pp);
 
 			//dreapta jos
-			LinearGradientBrush br3 =  new LinearGradientBrush(new RectangleF(Width/2,Height/2,Width/2,Height/2),
+			using LinearGradientBrush br3 =  new LinearGradientBrush(new RectangleF(Width/2,Height/2,Width/2,Height/2),
 				_BackgroundColorEnd,_HoverInsideColorTop,LinearGradientMode.ForwardDiagonal);
 			PointF[] ppp = new PointF[4];
 			ppp[0] = new PointF(Width/2,Height/2);
@@ -487,7 +490,7 @@ namespace LandaLia
 			e.Graphics.FillPolygon(br3,ppp);
 
 			//dreapta sus
-			LinearGradientBrush br4 =  new LinearGradientBrush(new RectangleF(Width/2,0,Width/2,Height/2),
+			using LinearGradientBrush br4 =  new LinearGradientBrush(new RectangleF(Width/2,0,Width/2,Height/2),
 				_HoverInsideColorTop,_BackgroundColorEnd,LinearGradientMode.BackwardDiagonal);
             PointF[] pppp;
 
@@ -524,7 +527,7 @@ namespace LandaLia
 			// fields changed.
 			_BackgroundColorEnd = Color.FromArgb(0,_HoverInsideColorTop);
 
-			LinearGradientBrush br1 =  new LinearGradientBrush(new RectangleF(0,0,Width/2,Height/2),
+			using LinearGradientBrush br1 =  new LinearGradientBrush(new RectangleF(0,0,Width/2,Height/2),
 				Color.Transparent,_BackgroundColorEnd,LinearGradientMode.Vertical);
 			bool useFeather = true;
 			if(_CornerFeather < 4)
@@ -567,7 +570,7 @@ namespace LandaLia
 
 
 			//stanga jos
-			LinearGradientBrush br2 =  new LinearGradientBrush(new RectangleF(0,Height/2,Width/2,Height/2),
+			using LinearGradientBrush br2 =  new LinearGradientBrush(new RectangleF(0,Height/2,Width/2,Height/2),
 				_BackgroundColorEnd,_HoverInsideColorTop,LinearGradientMode.ForwardDiagonal);
 			PointF[] pp = new PointF[4];
 			pp[0] = new PointF(_CornerFeather,Height/2);
@@ -578,7 +581,7 @@ namespace LandaLia
 			e.Graphics.FillPolygon(br2,pp);
 
 			//dreapta jos
-			LinearGradientBrush br3 =  new LinearGradientBrush(new RectangleF(Width/2,Height/2,Width/2,Height/2),
+			using LinearGradientBrush br3 =  new LinearGradientBrush(new RectangleF(Width/2,Height/2,Width/2,Height/2),
 				_BackgroundColorEnd,_HoverInsideColorTop,LinearGradientMode.BackwardDiagonal);
 			PointF[] ppp = new PointF[4];
 			ppp[0] = new PointF(Width/2,Height/2);
@@ -794,7 +797,8 @@ namespace LandaLia
 				_Text = value;
 				// The size is recalculated immediately, using the same formula as OnPaint, so
 				// rearrangeTabs below sees the new Width when it moves the following tabs.
-				SizeF sizeOfTheString = CreateGraphics().MeasureString(_Text,Font);
+				SizeF sizeOfTheString;
+				using (Graphics g = CreateGraphics()) sizeOfTheString = g.MeasureString(_Text,Font);
 				Width = (int)(textLocation(sizeOfTheString).X + sizeOfTheString.Width + 15);
 				Height = 23;
 				Refresh();

@@ -14,7 +14,7 @@ namespace LandaLia
         private kTabButton ktab;
         #endregion
 
-        private kTabButtonDesigner() : base()
+        public kTabButtonDesigner() : base()
         { }
 
         public override void Initialize(System.ComponentModel.IComponent component)

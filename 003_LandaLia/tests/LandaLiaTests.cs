@@ -1,4 +1,5 @@
 using System;
+using System.Linq;
 using System.Drawing;
 using System.Windows.Forms;
 using LandaLia;
@@ -67,6 +68,16 @@ public class kButtonComboTests
     }
 
     [Fact]
+    public void BackFromBottomTheArrowIsAStripAgain()
+    {
+        var combo = new kButtonCombo { Size = new Size(136, 51) };
+        combo.ArrowStyle = ArrowDisplayStyle.Bottom;
+        combo.ArrowStyle = ArrowDisplayStyle.Right;
+        Assert.Equal(22, combo.kButtonRight.Width);
+        Assert.Equal(new Size(136 - 22 + 1, 51), combo.kButtonLeft.Size);
+    }
+
+    [Fact]
     public void HoverOnOneHalfLightsTheOther()
     {
         var combo = new kButtonCombo();
@@ -101,6 +112,43 @@ public class ListViewColumnSorterTests
     }
 }
 
+public class ListViewSortingExTests
+{
+    [Fact]
+    public void ATableOfOneColumnGivesItsValuesAsItems()
+    {
+        var set = new System.Data.DataSet();
+        var table = set.Tables.Add();
+        table.Columns.Add("name");
+        table.Rows.Add("alice");
+        table.Rows.Add("bob");
+        var list = new ListViewSortingEx { DataSource_DataSet = set };
+        Assert.Equal(new[] { "alice", "bob" }, list.Items.Cast<ListViewItem>().Select(item => item.Text).ToArray());
+    }
+}
+
+public class PanelTests
+{
+    [Fact]
+    public void APanelWithoutAGradientShareStillPaints()
+    {
+        var panel = new kPanel { Size = new Size(100, 60), GradientShare = 0f };
+        var bitmap = new Bitmap(100, 60);
+        panel.DrawToBitmap(bitmap, new Rectangle(0, 0, 100, 60));
+        Assert.NotEqual(0, bitmap.GetPixel(50, 30).A);
+    }
+
+    [Fact]
+    public void ACornerFeatherOtherThanTheDefaultIsSaved()
+    {
+        var panel = new kInsidePanel();
+        var feather = System.ComponentModel.TypeDescriptor.GetProperties(panel)["CornerFeather"];
+        Assert.False(feather.ShouldSerializeValue(panel));
+        panel.CornerFeather = 5;
+        Assert.True(feather.ShouldSerializeValue(panel));
+    }
+}
+
 public class TabControlExTests
 {
     [Fact]
@@ -116,5 +164,49 @@ public class TabControlExTests
         tabs.LabelWidth = new Size(10, 23);
         Assert.Equal(new Point(10, 1), first.Location);
         Assert.Equal(new Point(10 + first.Width, 1), second.Location);
+    }
+
+    [Fact]
+    public void ANewImageMovesTheFollowingTabsByTheNewWidth()
+    {
+        var tabs = new TabControlEx { ShowPicture = false };
+        var first = new kTabButton { ID = 0, TextCtrl = "first" };
+        var second = new kTabButton { ID = 1, TextCtrl = "second" };
+        tabs.Controls.Add(first);
+        tabs.Controls.Add(second);
+        tabs.LabelWidth = new Size(10, 23);
+        int narrow = first.Width;
+        first.Image = new Bitmap(40, 10);
+        Assert.Equal(narrow + 30, first.Width);
+        Assert.Equal(new Point(10 + first.Width, 1), second.Location);
+    }
+
+    [Fact]
+    public void LabelWidthReadsBackWhatWasSet()
+    {
+        var tabs = new TabControlEx { LabelWidth = new Size(40, 23) };
+        Assert.Equal(new Size(40, 23), tabs.LabelWidth);
+    }
+
+    [Fact]
+    public void APanelWithoutItsTabIsLaidOut()
+    {
+        var tabs = new TabControlEx();
+        var panel = new kPanel { ID = 3 };
+        tabs.Controls.Add(panel);
+        new Form().Controls.Add(tabs);
+        Assert.Same(panel, tabs.Controls[0]);
+    }
+
+    [Fact]
+    public void AHiddenLogoIsNotPainted()
+    {
+        var logo = new Bitmap(20, 20);
+        using (var g = Graphics.FromImage(logo)) g.Clear(Color.Red);
+        var tabs = new TabControlEx { Size = new Size(200, 100), ShowPicture = false, LogoPicturebox = logo, LogoPictureboxLocation = new Point(100, 50) };
+        tabs.ShowLogo = false;
+        var bitmap = new Bitmap(200, 100);
+        tabs.DrawToBitmap(bitmap, new Rectangle(0, 0, 200, 100));
+        Assert.NotEqual(Color.Red.ToArgb(), bitmap.GetPixel(110, 60).ToArgb());
     }
 }

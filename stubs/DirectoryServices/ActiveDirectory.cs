@@ -10,7 +10,7 @@ namespace System.DirectoryServices.ActiveDirectory
         public ActiveDirectoryOperationException(string message) : base(message) { }
     }
 
-    public class Forest
+    public class Forest : IDisposable
     {
         readonly string name;
 
@@ -31,9 +31,14 @@ namespace System.DirectoryServices.ActiveDirectory
         {
             get { return new DomainCollection(new Domain(name)); }
         }
+
+        /// <summary>Nothing to release: the forest is only a name here.</summary>
+        public void Dispose()
+        {
+        }
     }
 
-    public class Domain
+    public class Domain : IDisposable
     {
         internal Domain(string name)
         {
@@ -41,6 +46,11 @@ namespace System.DirectoryServices.ActiveDirectory
         }
 
         public string Name { get; private set; }
+
+        /// <summary>Nothing to release: the domain is only a name here.</summary>
+        public void Dispose()
+        {
+        }
     }
 
     public class DomainCollection : ReadOnlyCollectionBase

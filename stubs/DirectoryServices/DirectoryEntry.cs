@@ -9,7 +9,7 @@ namespace System.DirectoryServices
 {
     public enum AuthenticationTypes { None = 0, Secure = 1, Encryption = 2, ReadonlyServer = 4, Anonymous = 16, FastBind = 32, Signing = 64, Sealing = 128, Delegation = 256, ServerBind = 512 }
 
-    public class DirectoryEntry
+    public class DirectoryEntry : IDisposable
     {
         readonly string user, password;
         string server, dn, path;
@@ -130,6 +130,11 @@ namespace System.DirectoryServices
         internal string ServerName
         {
             get { return Ldap.Resolve(server); }
+        }
+
+        /// <summary>Nothing to release: the connections are kept per server and credentials (Ldap.Use).</summary>
+        public void Dispose()
+        {
         }
 
         /// <summary>Writes the changed properties to the directory.</summary>

@@ -11,7 +11,7 @@ namespace System.DirectoryServices
 {
     public enum SearchScope { Base = 0, OneLevel = 1, Subtree = 2 }
 
-    public class DirectorySearcher
+    public class DirectorySearcher : IDisposable
     {
         readonly DirectoryEntry root;
 
@@ -24,6 +24,11 @@ namespace System.DirectoryServices
 
         public string Filter { get; set; }
         public SearchScope SearchScope { get; set; }
+
+        /// <summary>Nothing to release: the search ran on a kept connection (Ldap.Use).</summary>
+        public void Dispose()
+        {
+        }
 
         public SearchResultCollection FindAll()
         {
@@ -46,7 +51,7 @@ namespace System.DirectoryServices
         }
     }
 
-    public class SearchResultCollection : IEnumerable
+    public class SearchResultCollection : IEnumerable, IDisposable
     {
         readonly List<SearchResult> results;
 
@@ -63,6 +68,11 @@ namespace System.DirectoryServices
         public IEnumerator GetEnumerator()
         {
             return results.GetEnumerator();
+        }
+
+        /// <summary>Nothing to release: the results are read in full by FindAll.</summary>
+        public void Dispose()
+        {
         }
     }
 
