@@ -87,8 +87,9 @@ Public Class AccountOptionsPanel
                 flag = False
 
                 Try
+                    ' Yes as soon as one value is above 0.
                     For Each item In child.Properties(UiStrings.ValueProperty7)
-                        flag = flag And (CInt(item) > 0)
+                        flag = flag Or (CInt(item) > 0)
                     Next
                 Catch
                 End Try

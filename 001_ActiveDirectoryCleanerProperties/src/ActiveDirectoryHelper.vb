@@ -15,9 +15,13 @@ Friend Class ActiveDirectoryHelper
             ' empty one adds nothing.
             If (domain = "") = False Then domain += "/"
             If String.IsNullOrEmpty(Username) = False Then
-                Return New DirectoryEntry(UiStrings.បᙂ + domain + DirectCast(New DirectoryEntry(UiStrings.ពᙂ + domain + UiStrings.កᙂ, Username, Password).Properties(namingContext).Value, String), Username, Password)
+                Using rootDse As New DirectoryEntry(UiStrings.ពᙂ + domain + UiStrings.កᙂ, Username, Password)
+                    Return New DirectoryEntry(UiStrings.បᙂ + domain + DirectCast(rootDse.Properties(namingContext).Value, String), Username, Password)
+                End Using
             Else
-                Return New DirectoryEntry(UiStrings.ណᙂ + domain + DirectCast(New DirectoryEntry(UiStrings.ge + domain + UiStrings.ធᙂ).Properties(namingContext).Value, String))
+                Using rootDse As New DirectoryEntry(UiStrings.ge + domain + UiStrings.ធᙂ)
+                    Return New DirectoryEntry(UiStrings.ណᙂ + domain + DirectCast(rootDse.Properties(namingContext).Value, String))
+                End Using
             End If
         Catch
             Return Nothing
@@ -32,12 +36,15 @@ Friend Class ActiveDirectoryHelper
         Dim adSearcher As New DirectorySearcher(htempDirectoryEntry)
         adSearcher.Filter = UiStrings.យᙂ
         Dim ConfigurationNames As New ArrayList()
-        For Each adSearchResult As SearchResult In adSearcher.FindAll()
-            Dim adDirEntry As DirectoryEntry = adSearchResult.GetDirectoryEntry
-            If adDirEntry Is Nothing Then Continue For
-            Dim configurationstring As String = adDirEntry.Parent.Properties(UiStrings.ឞᙂ).Value.ToString()
-            ConfigurationNames.Add(configurationstring)
-        Next
+        Using found As SearchResultCollection = adSearcher.FindAll()
+            For Each adSearchResult As SearchResult In found
+                Dim adDirEntry As DirectoryEntry = adSearchResult.GetDirectoryEntry
+                If adDirEntry Is Nothing Then Continue For
+                Dim configurationstring As String = adDirEntry.Parent.Properties(UiStrings.ឞᙂ).Value.ToString()
+                ConfigurationNames.Add(configurationstring)
+            Next
+        End Using
+        adSearcher.Dispose()
         Return ConfigurationNames
     End Function
 

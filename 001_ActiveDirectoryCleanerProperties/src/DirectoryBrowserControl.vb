@@ -101,15 +101,22 @@ Public Class DirectoryBrowserControl
             For Each Row In Grid.Rows
                 If Boolean.Parse(Row.Cells(0).Value.ToString) Then
                     Dim Entry As System.DirectoryServices.DirectoryEntry = CType(Row.Cells(0).Tag, System.DirectoryServices.DirectoryEntry)
-                    Entry.MoveTo(NewParent)
-                    Entry.CommitChanges()
+                    ' As with delete, one failed move shows a message and the loop goes on.
+                    Try
+                        Entry.MoveTo(NewParent)
+                        Entry.CommitChanges()
+                    Catch ex As Exception
+                        ShowError(UiStrings.MoveErrorPrefix & ex.Message)
+                    End Try
                 End If
             Next
+            NewParent.Dispose()
 
             If MainForm.ScanThread Is Nothing Then
                 Host.RunScan(MainForm._ScanType.ToString)
             End If
         End If
+        Picker.Dispose()
     End Sub
 
     Private Sub ExportMenu_Opening(ByVal Sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)

@@ -706,8 +706,9 @@ Public Class MainForm
         Dim target As String = CType(args(5), String)
         Dim results As Hashtable = CType(args(6), Hashtable)
         Dim query As String, server As String = SplitLdapPath(path, query)
+        Dim container As DirectoryEntry = Nothing
         Try
-            Dim container As New DirectoryEntry(path)
+            container = New DirectoryEntry(path)
             Dim entries As New ArrayList
             Dim grid As DataGridView, options As GroupBox, attributeNames As String()
 
@@ -769,10 +770,13 @@ Public Class MainForm
                         Next
                         entryData.Add(values)
                     End SyncLock
+                Else
+                    child.Dispose()
                 End If
             Next
         Catch
         Finally
+            If container IsNot Nothing Then container.Dispose()
             ' Keeps CompletedItems from passing TotalItems. With 4 paths, the bar shows 25, 50,
             ' 75 and 100 as each one finishes.
             ' The bar is set on the window's thread, where nothing waits for it.

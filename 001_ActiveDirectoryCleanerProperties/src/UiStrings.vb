@@ -122,6 +122,7 @@ Friend NotInheritable Class UiStrings
     Public Const MembersCountText As String = "Accounts found"
     Public Const MessageLabelName As String = "MessageLabel"
     Public Const MessageLabelText As String = "Scanning..."
+    Public Const MoveErrorPrefix As String = "The account could not be moved: "
     Public Const MoveToMenuItemName As String = "MoveToMenuItem"
     Public Const MoveToMenuItemText As String = "Move to..."
     Public Const NoAddressText As String = " (no address)"

@@ -217,6 +217,19 @@ Public Class JobTests
         Raise(scanning, "MoveToMenuItem_Click")
         Dim moved As String = davePath.Replace("OU=Sales,OU=Staff", "OU=Retired")
         Assert.Equal("Dave Brown", New DirectoryEntry(moved).Properties("cn").Value)
+        WaitForScan()
+
+        ' A row whose account is gone meanwhile fails to move: that is reported, the other ticked
+        ' row still moves and the scan runs again.
+        davePath = PathOf(dave)
+        Dim gone As New DirectoryEntry(PathOf(eve))
+        gone.DeleteTree()
+        Row(form, eve).Cells(0).Value = True
+        Row(form, dave).Cells(0).Value = True
+        answer.Start()
+        Assert.Equal(1, CloseErrorBoxes(Sub() Raise(scanning, "MoveToMenuItem_Click")))
+        Assert.Equal("Dave Brown", New DirectoryEntry(davePath.Replace("OU=Sales,OU=Staff", "OU=Retired")).Properties("cn").Value)
+        Assert.True(MainForm.ScanInProgress)
     End Sub
 
     <Fact>

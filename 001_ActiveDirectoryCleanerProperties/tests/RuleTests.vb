@@ -51,6 +51,8 @@ Public Class RuleTests
         Assert.Equal(" ", AccountOptionsPanel.FormatPropertyValue(bobEntry, "lockoutTime", "dc"))
         Assert.Equal("!" & DateTime.FromFileTime(134405100000000000L).ToString, AccountOptionsPanel.FormatPropertyValue(carolEntry, "lockoutTime", "dc"))
         Assert.Equal(" Yes", AccountOptionsPanel.FormatPropertyValue(carolEntry, "lockedOut", "dc"))
+        Assert.Equal(" Yes", AccountOptionsPanel.FormatPropertyValue(Account(Alice), "hasBadPasswords", "dc"))
+        Assert.Equal(" No", AccountOptionsPanel.FormatPropertyValue(bobEntry, "hasBadPasswords", "dc"))
         Assert.Equal("!dc#" & DateTime.FromFileTime(134396667000000000L).ToString, AccountOptionsPanel.FormatPropertyValue(bobEntry, "lastLogonServer", "dc"))
         Assert.Equal(UiStrings.UnknownFieldText, AccountOptionsPanel.FormatPropertyValue(bobEntry, "nothing", "dc"))
         Assert.Contains("127.0.0.1", AccountOptionsPanel.FormatPropertyValue(Account("CN=PC01,OU=Workstations,DC=example,DC=test"), "ipAddress", "dc"))

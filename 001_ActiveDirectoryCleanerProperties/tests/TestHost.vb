@@ -75,6 +75,22 @@ Friend Module TestHost
         End Using
     End Sub
 
+    ''' <summary>Runs work while closing each error box that the program shows; returns how many.</summary>
+    Public Function CloseErrorBoxes(ByVal work As Action) As Integer
+        Dim shown As New HashSet(Of Form)
+        Dim answer As New Timer With {.Interval = 50}
+        AddHandler answer.Tick, Sub()
+                                    For Each box As Form In Application.OpenForms.OfType(Of Form)().Where(Function(f) f.Text = UiStrings.ErrorCaption).ToArray()
+                                        shown.Add(box)
+                                        box.Close()
+                                    Next
+                                End Sub
+        answer.Start()
+        work()
+        answer.Stop()
+        Return shown.Count
+    End Function
+
     Public Function FindNode(ByVal nodes As TreeNodeCollection, ByVal text As String) As TreeNode
         For Each node As TreeNode In nodes
             If node.Text = text Then Return node
