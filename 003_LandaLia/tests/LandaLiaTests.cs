@@ -164,17 +164,7 @@ public class TabControlExTests
         tabs.LabelWidth = new Size(10, 23);
         Assert.Equal(new Point(10, 1), first.Location);
         Assert.Equal(new Point(10 + first.Width, 1), second.Location);
-    }
-
-    [Fact]
-    public void ANewImageMovesTheFollowingTabsByTheNewWidth()
-    {
-        var tabs = new TabControlEx { ShowPicture = false };
-        var first = new kTabButton { ID = 0, TextCtrl = "first" };
-        var second = new kTabButton { ID = 1, TextCtrl = "second" };
-        tabs.Controls.Add(first);
-        tabs.Controls.Add(second);
-        tabs.LabelWidth = new Size(10, 23);
+        // A new image widens its tab at once, and the following tab moves by the new width.
         int narrow = first.Width;
         first.Image = new Bitmap(40, 10);
         Assert.Equal(narrow + 30, first.Width);
