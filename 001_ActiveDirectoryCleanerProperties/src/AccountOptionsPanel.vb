@@ -9,10 +9,10 @@ Public Class AccountOptionsPanel
     Public Shared Sub SetAccountEnabled(ByVal child As DirectoryEntry, ByVal enable As Boolean)
         If (enable) Then
             ' The mask clears 0x2 and the top bit. For example, 0x202 becomes 0x200.
-            child.Properties(UiStrings.AccountControlProperty1).Value = CType(child.Properties(UiStrings.AccountControlProperty2).Value, Integer) And &H7FFFFFFD
+            child.Properties(UiStrings.AccountControlProperty).Value = CType(child.Properties(UiStrings.AccountControlProperty).Value, Integer) And &H7FFFFFFD
         Else
             ' For example, 0x200 Or 0x2 = 0x202. A value already holding 0x2 is unchanged.
-            child.Properties(UiStrings.AccountControlProperty3).Value = CType(child.Properties(UiStrings.AccountControlProperty4).Value, Integer) Or &H2
+            child.Properties(UiStrings.AccountControlProperty).Value = CType(child.Properties(UiStrings.AccountControlProperty).Value, Integer) Or &H2
         End If
         child.CommitChanges()
     End Sub
@@ -30,72 +30,72 @@ Public Class AccountOptionsPanel
         Dim item As Object
 
         Select Case field
-            Case UiStrings.ValueField0
-                Return "!" & sp & "#" & ActiveDirectoryHelper.JoinFileTimeValues(child, UiStrings.FileTimeProperty0)
-            Case UiStrings.ValueField1
+            Case UiStrings.LastLogonServerField
+                Return "!" & sp & "#" & ActiveDirectoryHelper.JoinFileTimeValues(child, UiStrings.LastLogonProperty)
+            Case UiStrings.AccountDisabledField
 
                 ' The empty Catch leaves intValue at 0, so an unreadable or missing value shows as
                 ' disabled. The same holds for each flag field below.
                 Try
-                    intValue = CType(child.Properties(UiStrings.ValueProperty1).Value, Integer)
+                    intValue = CType(child.Properties(UiStrings.AccountControlProperty).Value, Integer)
                 Catch
                 End Try
                 Return BoolToText((intValue And &H2) <> 0)
 
-            Case UiStrings.ValueField2
+            Case UiStrings.LockedOutField
                 Try
-                    intValue = CType(child.Properties(UiStrings.ValueProperty2).Value, Integer)
+                    intValue = CType(child.Properties(UiStrings.AccountControlProperty).Value, Integer)
                 Catch
                 End Try
                 Return BoolToText((intValue And &H10) <> 0)
 
-            Case UiStrings.ValueField3
+            Case UiStrings.LockoutTimeField
                 Try
-                    intValue = CType(child.Properties(UiStrings.ValueProperty3).Value, Integer)
+                    intValue = CType(child.Properties(UiStrings.AccountControlProperty).Value, Integer)
                 Catch
                 End Try
                 Dim varVal As Integer = intValue And &H10
 
                 ' Without the 0x10 bit, the result is a single space rather than a time.
                 If varVal <> 0 Then
-                    Return "!" & ActiveDirectoryHelper.JoinFileTimeValues(child, UiStrings.FileTimeProperty3)
+                    Return "!" & ActiveDirectoryHelper.JoinFileTimeValues(child, UiStrings.LockoutTimeProperty)
                 Else
                     Return " "
                 End If
 
-            Case UiStrings.ValueField4
+            Case UiStrings.PasswordNeverExpiresField
                 Try
-                    intValue = CType(child.Properties(UiStrings.ValueProperty4).Value, Integer)
+                    intValue = CType(child.Properties(UiStrings.AccountControlProperty).Value, Integer)
                 Catch
                 End Try
                 Return BoolToText((intValue And &H10000) <> 0)
-            Case UiStrings.ValueField5
+            Case UiStrings.PasswordExpiredField
                 Try
-                    intValue = CType(child.Properties(UiStrings.ValueProperty5).Value, Integer)
+                    intValue = CType(child.Properties(UiStrings.AccountControlProperty).Value, Integer)
                 Catch
                 End Try
                 Return BoolToText((intValue And &H800000) <> 0)
 
-            Case UiStrings.ValueField6
+            Case UiStrings.NeverLoggedOnField
                 Try
                     ' True only when the value is exactly 0. A failed read leaves it False.
-                    flag = (CType(child.Properties(UiStrings.ValueProperty6).Value, Long) = 0L)
+                    flag = (CType(child.Properties(UiStrings.LogonCountProperty).Value, Long) = 0L)
                 Catch
                 End Try
                 Return BoolToText(flag)
-            Case UiStrings.ValueField7
+            Case UiStrings.HasBadPasswordsField
                 flag = False
 
                 Try
                     ' Yes as soon as one value is above 0.
-                    For Each item In child.Properties(UiStrings.ValueProperty7)
+                    For Each item In child.Properties(UiStrings.BadPasswordCountProperty)
                         flag = flag Or (CInt(item) > 0)
                     Next
                 Catch
                 End Try
                 Return (BoolToText(flag))
 
-            Case UiStrings.ValueField8
+            Case UiStrings.IpAddressField
                 Dim varOutput As String = ""
 
                 Try

@@ -15,12 +15,12 @@ Friend Class ActiveDirectoryHelper
             ' empty one adds nothing.
             If (domain = "") = False Then domain += "/"
             If String.IsNullOrEmpty(Username) = False Then
-                Using rootDse As New DirectoryEntry(UiStrings.ពᙂ + domain + UiStrings.កᙂ, Username, Password)
-                    Return New DirectoryEntry(UiStrings.បᙂ + domain + DirectCast(rootDse.Properties(namingContext).Value, String), Username, Password)
+                Using rootDse As New DirectoryEntry(UiStrings.LdapPrefix + domain + UiStrings.RootDse, Username, Password)
+                    Return New DirectoryEntry(UiStrings.LdapPrefix + domain + DirectCast(rootDse.Properties(namingContext).Value, String), Username, Password)
                 End Using
             Else
-                Using rootDse As New DirectoryEntry(UiStrings.ge + domain + UiStrings.ធᙂ)
-                    Return New DirectoryEntry(UiStrings.ណᙂ + domain + DirectCast(rootDse.Properties(namingContext).Value, String))
+                Using rootDse As New DirectoryEntry(UiStrings.LdapPrefix + domain + UiStrings.RootDse)
+                    Return New DirectoryEntry(UiStrings.LdapPrefix + domain + DirectCast(rootDse.Properties(namingContext).Value, String))
                 End Using
             End If
         Catch
@@ -30,17 +30,17 @@ Friend Class ActiveDirectoryHelper
 
     Public Shared Function GetOrganizationalUnitNames(ByVal domain As String, _
                               ByVal Username As String, ByVal Password As String) As ArrayList
-        Dim htempDirectoryEntry As DirectoryEntry = ConnectToDomain(domain, UiStrings.រᙂ, Username, Password)
+        Dim htempDirectoryEntry As DirectoryEntry = ConnectToDomain(domain, UiStrings.ConfigurationNamingContext, Username, Password)
         ' Nothing means the connection failed, which is distinct from an empty list.
         If (htempDirectoryEntry Is Nothing) Then Return Nothing
         Dim adSearcher As New DirectorySearcher(htempDirectoryEntry)
-        adSearcher.Filter = UiStrings.យᙂ
+        adSearcher.Filter = UiStrings.DomainControllerFilter
         Dim ConfigurationNames As New ArrayList()
         Using found As SearchResultCollection = adSearcher.FindAll()
             For Each adSearchResult As SearchResult In found
                 Dim adDirEntry As DirectoryEntry = adSearchResult.GetDirectoryEntry
                 If adDirEntry Is Nothing Then Continue For
-                Dim configurationstring As String = adDirEntry.Parent.Properties(UiStrings.ឞᙂ).Value.ToString()
+                Dim configurationstring As String = adDirEntry.Parent.Properties(UiStrings.HostNameProperty).Value.ToString()
                 ConfigurationNames.Add(configurationstring)
             Next
         End Using
@@ -58,7 +58,7 @@ Friend Class ActiveDirectoryHelper
 
     Public Shared Function GetChildNamesByType(ByVal domain As String, ByVal type As String, _
                                ByVal Username As String, ByVal Password As String) As ArrayList
-        Dim htempDirectoryEntry As DirectoryEntry = ConnectToDomain(domain, UiStrings.ហᙂ, Username, Password)
+        Dim htempDirectoryEntry As DirectoryEntry = ConnectToDomain(domain, UiStrings.DefaultNamingContext, Username, Password)
         If (htempDirectoryEntry Is Nothing) Then Return Nothing
         Dim adDomainEntry As DirectoryEntry
         Dim adOUEntry As DirectoryEntry
@@ -69,7 +69,7 @@ Friend Class ActiveDirectoryHelper
             ' at once.
             If adDomainEntry.Name <> type Then Continue For
             For Each adOUEntry In adDomainEntry.Children
-                adReturnArray.Add(DirectCast(adOUEntry.Properties(UiStrings.អᙂ).Value, String))
+                adReturnArray.Add(DirectCast(adOUEntry.Properties(UiStrings.NameProperty).Value, String))
             Next
             Return adReturnArray
         Next
@@ -108,11 +108,11 @@ Friend Class ActiveDirectoryHelper
         If adObject.Length >= 3 AndAlso adObject.Chars(2) = "="c Then
             tempString = adObject.Substring(0, 2)
             Select Case tempString
-                Case UiStrings.ឤᙂ
+                Case UiStrings.OrganizationalUnitKey
                     Return 1
-                Case UiStrings.ឦᙂ
+                Case UiStrings.CommonNameKey
                     Return 2
-                Case UiStrings.ឨᙂ
+                Case UiStrings.DomainComponentKey
                     Return 3
                 Case Else
                     Return 0
@@ -131,9 +131,9 @@ Friend Class ActiveDirectoryHelper
             For Each o In de.Properties([property])
                 oValue = o.ToString
                 If decorate Then
-                    sReturn += ExtractRdnValue(oValue) & UiStrings.ឪᙂ
+                    sReturn += ExtractRdnValue(oValue) & UiStrings.ValueSeparator
                 Else
-                    sReturn += oValue & UiStrings.ឬᙂ
+                    sReturn += oValue & UiStrings.ValueSeparator
                 End If
             Next
 
@@ -142,7 +142,7 @@ Friend Class ActiveDirectoryHelper
             ' Drops the trailing separator, so each separator must be exactly two characters.
             Return sReturn.Substring(0, sReturn.Length - 2)
         Catch ex As Exception
-            Return UiStrings.ឮᙂ & ex.Message
+            Return UiStrings.ErrorPrefix & ex.Message
         End Try
     End Function
 
@@ -152,14 +152,14 @@ Friend Class ActiveDirectoryHelper
             For Each o As Object In de.Properties([property])
                 ' A non-Boolean value throws and is returned as error text.
                 Dim b As Boolean = DirectCast(o, Boolean)
-                sReturn += If(b = True, UiStrings.ឲᙂ, UiStrings.ឰᙂ) & UiStrings.gh
+                sReturn += If(b = True, UiStrings.TrueText, UiStrings.FalseText) & UiStrings.ValueSeparator
             Next
 
             If (sReturn = "") = True Then Return ""
 
             Return sReturn.Substring(0, sReturn.Length - 2)
         Catch ex As Exception
-            Return UiStrings.gj & ex.Message
+            Return UiStrings.ErrorPrefix & ex.Message
         End Try
     End Function
 
@@ -181,15 +181,15 @@ Friend Class ActiveDirectoryHelper
                 Catch
                     sInner = " "
                 End Try
-                If sInner = UiStrings.gl Then sInner = " "
-                sReturn += sInner & UiStrings.gn
+                If sInner = UiStrings.ZeroFileTimeText Then sInner = " "
+                sReturn += sInner & UiStrings.ValueSeparator
             Next
 
             If (sReturn = "") = True Then Return ""
 
             Return sReturn.Substring(0, sReturn.Length - 2)
         Catch ex As Exception
-            Return UiStrings.gp & ex.Message
+            Return UiStrings.ErrorPrefix & ex.Message
         End Try
     End Function
 
@@ -197,7 +197,7 @@ Friend Class ActiveDirectoryHelper
         Dim iIndex1 As Integer = s.IndexOf("="c)
         Dim iIndex2 As Integer = s.IndexOf(","c)
         ' For "Pabc,rest", where P is the three-character prefix, this returns "abc".
-        If s.Length >= 3 AndAlso s.Substring(0, 3) = UiStrings.gr Then
+        If s.Length >= 3 AndAlso s.Substring(0, 3) = UiStrings.CommonNamePrefix Then
             If iIndex2 < 0 Then
                 Return s.Substring(3)
             Else

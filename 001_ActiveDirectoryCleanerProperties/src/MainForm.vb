@@ -43,7 +43,7 @@ Public Class MainForm
     ''' </summary>
     Private _settingsPath As String = IO.Path.GetDirectoryName _
         (Application.ExecutablePath) _
-        & UiStrings.dh
+        & UiStrings.SettingsFileName
     Private _scanLock As New Object
     Public Shared ScanThread As Thread = Nothing, ScanInProgress As Boolean = False,
     SearchRoot As String = Nothing, SearchFilter As String = Nothing
@@ -109,18 +109,18 @@ Public Class MainForm
     Handles btnShowUsers.Click
 
         ActivatePanels(pnl_users, OuBrowser)
-        btnStart.TextCtrl = UiStrings.ᠠ
+        btnStart.TextCtrl = UiStrings.StartButtonText
         Cursor.Current = Cursors.WaitCursor
-        OuBrowser.ឞ.Text = UiStrings.ᠢ
+        OuBrowser.ឞ.Text = UiStrings.UsersBrowserTitle
         OuBrowser.រ.Items.Clear()
-        OuBrowser.រ.Items.Add(UiStrings.ᠤ)
+        OuBrowser.រ.Items.Add(UiStrings.DomainPrompt)
         OuBrowser.OuTreeView.Nodes.Clear()
-        If Not OuBrowser.SelectedPath = UiStrings.ᠦ Then
+        If Not OuBrowser.SelectedPath = UiStrings.UserKind Then
             OuBrowser.អ.Nodes.Clear()
         End If
         ' SelectedPath records which account kind the browser was opened for. Refresh and Start read it later
         ' to choose between the computer panel and the user panel.
-        OuBrowser.SelectedPath = UiStrings.ᠨ
+        OuBrowser.SelectedPath = UiStrings.UserKind
         Dim domain As String
 
         For Each domain In ActiveDirectoryHelper.GetDomains()
@@ -136,17 +136,17 @@ Public Class MainForm
     Handles btnShowComputers.Click
 
         ActivatePanels(pnl_users, OuBrowser)
-        btnStart.TextCtrl = UiStrings.ᠪ
+        btnStart.TextCtrl = UiStrings.StartButtonText
         Cursor.Current = Cursors.WaitCursor
 
-        OuBrowser.ឞ.Text = UiStrings.ᠬ
+        OuBrowser.ឞ.Text = UiStrings.ComputersBrowserTitle
         OuBrowser.រ.Items.Clear()
-        OuBrowser.រ.Items.Add(UiStrings.ᠮ)
+        OuBrowser.រ.Items.Add(UiStrings.DomainPrompt)
         OuBrowser.OuTreeView.Nodes.Clear()
-        If OuBrowser.SelectedPath = UiStrings.ᠰ Then
+        If OuBrowser.SelectedPath = UiStrings.UserKind Then
             OuBrowser.អ.Nodes.Clear()
         End If
-        OuBrowser.SelectedPath = UiStrings.ᠲ
+        OuBrowser.SelectedPath = UiStrings.ComputerKind
         Dim domains As ArrayList = ActiveDirectoryHelper.GetDomains(), domain As String
         If domains IsNot Nothing Then
             For Each domain In domains
@@ -166,14 +166,14 @@ Public Class MainForm
             ActivatePanels(pnl_main, nav_main1)
         ElseIf nav_user_properties.Visible OrElse nav_computer_properties1.Visible Then
             ActivatePanels(pnl_users, OuBrowser)
-            btnRefresh.TextCtrl = UiStrings.ᡂ
+            btnRefresh.TextCtrl = UiStrings.BackButtonText
         ElseIf nav_scanning.Visible Then
-            If OuBrowser.SelectedPath = UiStrings.ᡄ Then
+            If OuBrowser.SelectedPath = UiStrings.ComputerKind Then
                 ActivatePanels(pnl_users, nav_computer_properties1)
             Else
                 ActivatePanels(pnl_users, nav_user_properties)
             End If
-            btnStart.TextCtrl = UiStrings.ᡆ
+            btnStart.TextCtrl = UiStrings.StartButtonText
         End If
 
     End Sub
@@ -189,27 +189,27 @@ Public Class MainForm
                 ' Settings are written only when the panel's checkbox is checked. Otherwise the
                 ' file keeps its previous filters.
                 If nav_user_properties.lg.Checked Then SaveSettings()
-                _ScanType = UiStrings.ᡈ
+                _ScanType = UiStrings.UserKind
                 ActivatePanels(pnl_users, nav_scanning)
-                btnStart.TextCtrl = UiStrings.ᡊ
-                RunScan(UiStrings.ᡘ)
+                btnStart.TextCtrl = UiStrings.HomeButtonText
+                RunScan(UiStrings.UserKind)
             ElseIf nav_computer_properties1.Visible Then
                 If nav_computer_properties1._enabledCheck.Checked Then SaveSettings()
-                _ScanType = UiStrings.ᡎ
+                _ScanType = UiStrings.ComputerKind
                 ActivatePanels(pnl_users, nav_scanning)
-                btnStart.TextCtrl = UiStrings.di
-                RunScan(UiStrings.ᡒ)
+                btnStart.TextCtrl = UiStrings.HomeButtonText
+                RunScan(UiStrings.ComputerKind)
 
             ElseIf OuBrowser.Visible Then
                 ' Reloading here restores the saved checkbox states before the filter panel is
                 ' shown.
                 LoadSettings()
-                If OuBrowser.SelectedPath = UiStrings.ᡔ Then
+                If OuBrowser.SelectedPath = UiStrings.ComputerKind Then
                     ActivatePanels(pnl_users, nav_computer_properties1)
                 Else
                     ActivatePanels(pnl_users, nav_user_properties)
                 End If
-                btnRefresh.TextCtrl = UiStrings.ᡖ
+                btnRefresh.TextCtrl = UiStrings.BackButtonText
             ElseIf nav_scanning.Visible Then
                 ActivatePanels(pnl_main, nav_main1)
             End If
@@ -248,10 +248,10 @@ Public Class MainForm
     Private Sub ShowAbout(ByVal sender As Object, ByVal e As System.EventArgs)
 
         Try
-            Process.Start(UiStrings.ᡀ)
+            Process.Start(UiStrings.AboutPageAddress)
 
         Catch
-            MessageBox.Show(UiStrings.ᡚ)
+            MessageBox.Show(UiStrings.AboutPageErrorMessage)
 
         End Try
     End Sub
@@ -298,22 +298,22 @@ Public Class MainForm
         For Each chk In nav_user_properties.lf.Controls
             builder.Append(If(chk.Checked, "1"c, "0"c))
         Next
-        builder.Append(UiStrings.ᡙ)
+        builder.Append(UiStrings.SettingsLineEnd)
 
         'save Computerfilter
         For Each chk In nav_computer_properties1._optionsGroup.Controls
             builder.Append(If(chk.Checked, "1"c, "0"c))
         Next
-        builder.Append(UiStrings.ᡞ)
+        builder.Append(UiStrings.SettingsLineEnd)
 
-        builder.Append(nav_connect.UserNameTextBox.Text & UiStrings.ᡠ)
+        builder.Append(nav_connect.UserNameTextBox.Text & UiStrings.SettingsLineEnd)
 
         ' The password is protected for the current Windows user and stored as Base64. Another
         ' user, or another machine, cannot turn it back into the password.
-        builder.Append(ProtectSetting(nav_connect.PasswordTextBox.Text) & UiStrings.ᡢ)
+        builder.Append(ProtectSetting(nav_connect.PasswordTextBox.Text) & UiStrings.SettingsLineEnd)
 
         For Each key In nav_domaincontrollers1._excludedItems.Keys
-            builder.Append(key & UiStrings.ᡤ)
+            builder.Append(key & UiStrings.SettingsLineEnd)
         Next
         IO.File.WriteAllText(_settingsPath, builder.ToString)
 
@@ -467,14 +467,14 @@ Public Class MainForm
                     servers.Add(server, names)
                 End If
                 For Each name As String In CType(servers(server), ArrayList)
-                    Dim path As String = UiStrings.ᡦ & name & "/" & query
+                    Dim path As String = UiStrings.LdapPrefix & name & "/" & query
                     ' A path reached through more than one tree node is queued once.
                     If Not queue.Contains(path) Then queue.Enqueue(path)
                 Next
                 EnqueueContainers(queue, node)
             Next
         Catch
-            MessageBox.Show(UiStrings.ᡨ, UiStrings.ᡪ, MessageBoxButtons.OK, MessageBoxIcon.Hand)
+            MessageBox.Show(UiStrings.ControllersErrorMessage, UiStrings.ErrorCaption, MessageBoxButtons.OK, MessageBoxIcon.Hand)
         End Try
     End Sub
 
@@ -601,9 +601,9 @@ Public Class MainForm
                 Dim entry As DirectoryEntry = _
                     CType(entryData(0), DirectoryEntry)
                 row.Cells(0).Tag = entry
-                row.Cells(0).Value = UiStrings.ᡬ
-                row.Cells(0).Value = UiStrings.ᡮ
-                row.Cells(1).Value = entry.Properties(UiStrings.ᡰ)(0).ToString
+                row.Cells(0).Value = UiStrings.TrueText
+                row.Cells(0).Value = UiStrings.FalseText
+                row.Cells(1).Value = entry.Properties(UiStrings.AccountNameProperty)(0).ToString
                 row.Cells(2).Value = key
                 Try
                     Dim col As Integer = 0
@@ -721,7 +721,7 @@ Public Class MainForm
                     ' The results table is shared by all container threads. The lock covers both
                     ' the key check and the append.
                     SyncLock results
-                        Dim key As String = ActiveDirectoryHelper.JoinPropertyValues(child, UiStrings.ᡲ, False)
+                        Dim key As String = ActiveDirectoryHelper.JoinPropertyValues(child, UiStrings.DistinguishedNameProperty, False)
                         If Not results.ContainsKey(key) Then
                             Dim newEntry As New ArrayList
                             newEntry.Add(child)
@@ -757,12 +757,12 @@ Public Class MainForm
                                         Case "%"c
                                             attribute = CStr(op) & ActiveDirectoryHelper.JoinBooleanValues(child, attribute)
                                         Case Else
-                                            attribute = UiStrings.ᢂ
+                                            attribute = UiStrings.UnknownOperatorText
                                     End Select
                                 Catch ex As System.Exception
                                     ' The error message is stored in place of the value, so this
                                     ' column still gets a cell.
-                                    attribute = UiStrings.ᢄ & ex.Message
+                                    attribute = UiStrings.ScanErrorPrefix & ex.Message
                                 End Try
                                 values.Add(attribute)
                             End If
@@ -801,17 +801,17 @@ Public Class MainForm
     Private Shared Sub GetScanTargets(ByVal form As MainForm, ByVal target As String, _
     ByRef grid As DataGridView, ByRef options As GroupBox, _
     ByRef names As String())
-        If target = UiStrings.dk Then
+        If target = UiStrings.ComputerKind Then
             grid = form.nav_scanning.Grid
             options = form.nav_computer_properties1._optionsGroup
             names = AccountOptionsPanel.OptionNames
-            grid.Columns(1).HeaderText = UiStrings.ᢈ
+            grid.Columns(1).HeaderText = UiStrings.ComputerColumnHeader
 
         Else
             grid = form.nav_scanning.Grid
             options = form.nav_user_properties.lf
             names = AttributeNavigation.ឆ
-            grid.Columns(1).HeaderText = UiStrings.ᢊ
+            grid.Columns(1).HeaderText = UiStrings.UserColumnHeader
         End If
     End Sub
 

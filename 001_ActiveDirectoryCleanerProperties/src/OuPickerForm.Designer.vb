@@ -28,27 +28,27 @@ Partial Class OuPickerForm
         '
         Me.label1.AutoSize = True
         Me.label1.Location = New System.Drawing.Point(12, 9)
-        Me.label1.Name = UiStrings.jy
+        Me.label1.Name = UiStrings.OuPickerLabel1Name
         Me.label1.Size = New System.Drawing.Size(32, 13)
         Me.label1.TabIndex = 0
-        Me.label1.Text = UiStrings.ka
+        Me.label1.Text = UiStrings.OuPickerMoveText
         '
         'DescriptionText
         '
         Me.DescriptionText.Location = New System.Drawing.Point(48, 9)
-        Me.DescriptionText.Name = UiStrings.kc
+        Me.DescriptionText.Name = UiStrings.OuPickerDescriptionName
         Me.DescriptionText.Size = New System.Drawing.Size(317, 40)
         Me.DescriptionText.TabIndex = 1
-        Me.DescriptionText.Text = UiStrings.ke
+        Me.DescriptionText.Text = UiStrings.OuPickerDescriptionText
         '
         'label2
         '
         Me.label2.AutoSize = True
         Me.label2.Location = New System.Drawing.Point(12, 63)
-        Me.label2.Name = UiStrings.kg
+        Me.label2.Name = UiStrings.OuPickerLabel2Name
         Me.label2.Size = New System.Drawing.Size(52, 13)
         Me.label2.TabIndex = 2
-        Me.label2.Text = UiStrings.ki
+        Me.label2.Text = UiStrings.OuPickerContainerText
         '
         'OuTreeView
         '
@@ -57,7 +57,7 @@ Partial Class OuPickerForm
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.OuTreeView.HideSelection = False
         Me.OuTreeView.Location = New System.Drawing.Point(15, 79)
-        Me.OuTreeView.Name = UiStrings.kk
+        Me.OuTreeView.Name = UiStrings.OuPickerTreeViewName
         Me.OuTreeView.ShowNodeToolTips = True
         Me.OuTreeView.Size = New System.Drawing.Size(350, 289)
         Me.OuTreeView.TabIndex = 16
@@ -66,20 +66,20 @@ Partial Class OuPickerForm
         '
         Me.BUTTON_OK.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.BUTTON_OK.Location = New System.Drawing.Point(209, 382)
-        Me.BUTTON_OK.Name = UiStrings.km
+        Me.BUTTON_OK.Name = UiStrings.OuPickerOkButtonName
         Me.BUTTON_OK.Size = New System.Drawing.Size(75, 23)
         Me.BUTTON_OK.TabIndex = 17
-        Me.BUTTON_OK.Text = UiStrings.ko
+        Me.BUTTON_OK.Text = UiStrings.OuPickerOkButtonText
         Me.BUTTON_OK.UseVisualStyleBackColor = True
         '
         'buttonCancel
         '
         Me.BUTTON_CANCEL.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.BUTTON_CANCEL.Location = New System.Drawing.Point(290, 382)
-        Me.BUTTON_CANCEL.Name = UiStrings.kq
+        Me.BUTTON_CANCEL.Name = UiStrings.OuPickerCancelButtonName
         Me.BUTTON_CANCEL.Size = New System.Drawing.Size(75, 23)
         Me.BUTTON_CANCEL.TabIndex = 18
-        Me.BUTTON_CANCEL.Text = UiStrings.ks
+        Me.BUTTON_CANCEL.Text = UiStrings.OuPickerCancelButtonText
         Me.BUTTON_CANCEL.UseVisualStyleBackColor = True
         '
         'OuPickerForm
@@ -95,8 +95,8 @@ Partial Class OuPickerForm
         Me.Controls.Add(Me.label2)
         Me.Controls.Add(Me.DescriptionText)
         Me.Controls.Add(Me.label1)
-        Me.Name = UiStrings.ku
-        Me.Text = UiStrings.kw
+        Me.Name = UiStrings.OuPickerFormName
+        Me.Text = UiStrings.OuPickerFormText
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

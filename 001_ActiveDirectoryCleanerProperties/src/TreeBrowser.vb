@@ -22,7 +22,7 @@ Public Class TreeBrowser
         If រ.SelectedIndex < 1 Then Exit Sub
         Cursor.Current = Cursors.WaitCursor
         Dim domain As String = CStr(រ.SelectedItem)
-        Dim root As System.DirectoryServices.DirectoryEntry = ActiveDirectoryHelper.ConnectToDomain(domain, UiStrings.ហᙂ, MainForm.SearchRoot, MainForm.SearchFilter)
+        Dim root As System.DirectoryServices.DirectoryEntry = ActiveDirectoryHelper.ConnectToDomain(domain, UiStrings.DefaultNamingContext, MainForm.SearchRoot, MainForm.SearchFilter)
         If root IsNot Nothing Then
             Dim node As TreeNode = AddNode(OuTreeView.Nodes, domain, root.Path, ActiveDirectoryHelper.GetObjectKind(root.Name))
             LoadChildren(node)

@@ -57,7 +57,7 @@ Public Class RuleTests
         Assert.Equal(UiStrings.UnknownFieldText, AccountOptionsPanel.FormatPropertyValue(bobEntry, "nothing", "dc"))
         Assert.Contains("127.0.0.1", AccountOptionsPanel.FormatPropertyValue(Account("CN=PC01,OU=Workstations,DC=example,DC=test"), "ipAddress", "dc"))
         Assert.Equal(UiStrings.NoAddressText, AccountOptionsPanel.FormatPropertyValue(Account("CN=PC02,OU=Workstations,DC=example,DC=test"), "ipAddress", "dc"))
-        For Each text As String In {UiStrings.EnabledText, UiStrings.DisabledText, UiStrings.NoAddressText, UiStrings.UnknownFieldText, UiStrings.ᢂ, UiStrings.ᢄ}
+        For Each text As String In {UiStrings.EnabledText, UiStrings.DisabledText, UiStrings.NoAddressText, UiStrings.UnknownFieldText, UiStrings.UnknownOperatorText, UiStrings.ScanErrorPrefix}
             Assert.True(text(0) < "0"c, text)
         Next
     End Sub

@@ -11,7 +11,7 @@ Friend Module TestHost
 
     Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
 
-    Public ReadOnly SettingsPath As String = IO.Path.GetDirectoryName(Application.ExecutablePath) & UiStrings.dh
+    Public ReadOnly SettingsPath As String = IO.Path.GetDirectoryName(Application.ExecutablePath) & UiStrings.SettingsFileName
 
     Public Function Part(Of T)(ByVal owner As Object, ByVal name As String) As T
         Dim prop As PropertyInfo = owner.GetType().GetProperty(name, Flags)
