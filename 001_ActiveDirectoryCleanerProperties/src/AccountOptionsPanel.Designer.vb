@@ -32,7 +32,7 @@ Partial Class AccountOptionsPanel
         Me.chkOption12 = New System.Windows.Forms.CheckBox()
         Me.chkOption13 = New System.Windows.Forms.CheckBox()
         Me.chkOption10 = New System.Windows.Forms.CheckBox()
-        Me._enabledCheck = New System.Windows.Forms.CheckBox()
+        Me._saveSettingsCheck = New System.Windows.Forms.CheckBox()
         Me._optionsGroup.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -229,26 +229,26 @@ Partial Class AccountOptionsPanel
         Me.chkOption10.Visible = False
         AddHandler chkOption10.CheckedChanged, AddressOf Me.chkOption10_CheckedChanged
         '
-        '_enabledCheck
+        '_saveSettingsCheck
         '
-        Me._enabledCheck.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me._enabledCheck.AutoSize = True
-        Me._enabledCheck.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me._enabledCheck.Checked = True
-        Me._enabledCheck.CheckState = System.Windows.Forms.CheckState.Checked
-        Me._enabledCheck.Location = New System.Drawing.Point(34, 307)
-        Me._enabledCheck.Name = UiStrings.EnabledCheckName
-        Me._enabledCheck.Size = New System.Drawing.Size(161, 17)
-        Me._enabledCheck.TabIndex = 16
-        Me._enabledCheck.Text = UiStrings.EnabledCheckText
-        Me._enabledCheck.UseVisualStyleBackColor = True
+        Me._saveSettingsCheck.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me._saveSettingsCheck.AutoSize = True
+        Me._saveSettingsCheck.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me._saveSettingsCheck.Checked = True
+        Me._saveSettingsCheck.CheckState = System.Windows.Forms.CheckState.Checked
+        Me._saveSettingsCheck.Location = New System.Drawing.Point(34, 307)
+        Me._saveSettingsCheck.Name = UiStrings.SaveSettingsCheckName
+        Me._saveSettingsCheck.Size = New System.Drawing.Size(161, 17)
+        Me._saveSettingsCheck.TabIndex = 16
+        Me._saveSettingsCheck.Text = UiStrings.SaveSettingsCheckText
+        Me._saveSettingsCheck.UseVisualStyleBackColor = True
         '
         'AccountOptionsPanel
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.White
-        Me.Controls.Add(Me._enabledCheck)
+        Me.Controls.Add(Me._saveSettingsCheck)
         Me.Controls.Add(Me._optionsGroup)
         Me.Controls.Add(Me.lblAction)
         Me.Controls.Add(Me.chkOption10)
@@ -277,7 +277,7 @@ Partial Class AccountOptionsPanel
     Private chkOption13 As System.Windows.Forms.CheckBox
     Private chkOption6 As System.Windows.Forms.CheckBox
     Public _optionsGroup As System.Windows.Forms.GroupBox
-    Public _enabledCheck As System.Windows.Forms.CheckBox
+    Public _saveSettingsCheck As System.Windows.Forms.CheckBox
     Private chkOption0 As System.Windows.Forms.CheckBox
 
 #End Region

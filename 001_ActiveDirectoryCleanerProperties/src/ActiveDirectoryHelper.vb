@@ -28,24 +28,24 @@ Friend Class ActiveDirectoryHelper
         End Try
     End Function
 
-    Public Shared Function GetOrganizationalUnitNames(ByVal domain As String, _
+    Public Shared Function GetDomainControllerNames(ByVal domain As String, _
                               ByVal Username As String, ByVal Password As String) As ArrayList
-        Dim htempDirectoryEntry As DirectoryEntry = ConnectToDomain(domain, UiStrings.ConfigurationNamingContext, Username, Password)
+        Dim configurationEntry As DirectoryEntry = ConnectToDomain(domain, UiStrings.ConfigurationNamingContext, Username, Password)
         ' Nothing means the connection failed, which is distinct from an empty list.
-        If (htempDirectoryEntry Is Nothing) Then Return Nothing
-        Dim adSearcher As New DirectorySearcher(htempDirectoryEntry)
+        If (configurationEntry Is Nothing) Then Return Nothing
+        Dim adSearcher As New DirectorySearcher(configurationEntry)
         adSearcher.Filter = UiStrings.DomainControllerFilter
-        Dim ConfigurationNames As New ArrayList()
+        Dim controllerNames As New ArrayList()
         Using found As SearchResultCollection = adSearcher.FindAll()
             For Each adSearchResult As SearchResult In found
                 Dim adDirEntry As DirectoryEntry = adSearchResult.GetDirectoryEntry
                 If adDirEntry Is Nothing Then Continue For
-                Dim configurationstring As String = adDirEntry.Parent.Properties(UiStrings.HostNameProperty).Value.ToString()
-                ConfigurationNames.Add(configurationstring)
+                Dim hostName As String = adDirEntry.Parent.Properties(UiStrings.HostNameProperty).Value.ToString()
+                controllerNames.Add(hostName)
             Next
         End Using
         adSearcher.Dispose()
-        Return ConfigurationNames
+        Return controllerNames
     End Function
 
     Public Shared Function GetDomains() As ArrayList
@@ -58,13 +58,13 @@ Friend Class ActiveDirectoryHelper
 
     Public Shared Function GetChildNamesByType(ByVal domain As String, ByVal type As String, _
                                ByVal Username As String, ByVal Password As String) As ArrayList
-        Dim htempDirectoryEntry As DirectoryEntry = ConnectToDomain(domain, UiStrings.DefaultNamingContext, Username, Password)
-        If (htempDirectoryEntry Is Nothing) Then Return Nothing
+        Dim domainEntry As DirectoryEntry = ConnectToDomain(domain, UiStrings.DefaultNamingContext, Username, Password)
+        If (domainEntry Is Nothing) Then Return Nothing
         Dim adDomainEntry As DirectoryEntry
         Dim adOUEntry As DirectoryEntry
         Dim adReturnArray As New ArrayList()
 
-        For Each adDomainEntry In htempDirectoryEntry.Children
+        For Each adDomainEntry In domainEntry.Children
             ' Only the first child whose name equals type is read, and its children are returned
             ' at once.
             If adDomainEntry.Name <> type Then Continue For
@@ -82,8 +82,8 @@ Friend Class ActiveDirectoryHelper
             Dim ObjectsHashtable As Hashtable = New Hashtable(1024, 0.5F)
             Dim adExplorerDirectory As DirectoryEntry
             ' An empty path binds a default DirectoryEntry.
-            Dim IsluService As Boolean = (adspath = "")
-            If (IsluService = False) Then
+            Dim isEmptyPath As Boolean = (adspath = "")
+            If (isEmptyPath = False) Then
                 adExplorerDirectory = New DirectoryEntry(adspath)
             Else
                 adExplorerDirectory = New DirectoryEntry()

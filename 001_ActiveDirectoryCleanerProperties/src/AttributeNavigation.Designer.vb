@@ -13,7 +13,7 @@ Partial Class AttributeNavigation
 
     Private Sub InitializeComponent()
         Me.lblAction = New System.Windows.Forms.Label
-        Me.lf = New System.Windows.Forms.GroupBox
+        Me._optionsGroup = New System.Windows.Forms.GroupBox
         Me.chkAttribute0 = New System.Windows.Forms.CheckBox
         Me.chkAttribute1 = New System.Windows.Forms.CheckBox
         Me.chkAttribute2 = New System.Windows.Forms.CheckBox
@@ -39,8 +39,8 @@ Partial Class AttributeNavigation
         Me.chkAttribute22 = New System.Windows.Forms.CheckBox
         Me.chkAttribute23 = New System.Windows.Forms.CheckBox
         Me.chkAttribute24 = New System.Windows.Forms.CheckBox
-        Me.lg = New System.Windows.Forms.CheckBox
-        Me.lf.SuspendLayout()
+        Me._saveSettingsCheck = New System.Windows.Forms.CheckBox
+        Me._optionsGroup.SuspendLayout()
         Me.SuspendLayout()
         'lblAction
         Me.lblAction.AutoSize = True
@@ -49,40 +49,40 @@ Partial Class AttributeNavigation
         Me.lblAction.Name = "lblAction"
         Me.lblAction.TabIndex = 0
         Me.lblAction.Text = "User columns"
-        'lf
-        Me.lf.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+        '_optionsGroup
+        Me._optionsGroup.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                         Or System.Windows.Forms.AnchorStyles.Left) _
                         Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.lf.Controls.Add(Me.chkAttribute0)
-        Me.lf.Controls.Add(Me.chkAttribute1)
-        Me.lf.Controls.Add(Me.chkAttribute2)
-        Me.lf.Controls.Add(Me.chkAttribute3)
-        Me.lf.Controls.Add(Me.chkAttribute4)
-        Me.lf.Controls.Add(Me.chkAttribute5)
-        Me.lf.Controls.Add(Me.chkAttribute6)
-        Me.lf.Controls.Add(Me.chkAttribute7)
-        Me.lf.Controls.Add(Me.chkAttribute8)
-        Me.lf.Controls.Add(Me.chkAttribute9)
-        Me.lf.Controls.Add(Me.chkAttribute10)
-        Me.lf.Controls.Add(Me.chkAttribute11)
-        Me.lf.Controls.Add(Me.chkAttribute12)
-        Me.lf.Controls.Add(Me.chkAttribute13)
-        Me.lf.Controls.Add(Me.chkAttribute14)
-        Me.lf.Controls.Add(Me.chkAttribute15)
-        Me.lf.Controls.Add(Me.chkAttribute16)
-        Me.lf.Controls.Add(Me.chkAttribute17)
-        Me.lf.Controls.Add(Me.chkAttribute18)
-        Me.lf.Controls.Add(Me.chkAttribute19)
-        Me.lf.Controls.Add(Me.chkAttribute20)
-        Me.lf.Controls.Add(Me.chkAttribute21)
-        Me.lf.Controls.Add(Me.chkAttribute22)
-        Me.lf.Controls.Add(Me.chkAttribute23)
-        Me.lf.Controls.Add(Me.chkAttribute24)
-        Me.lf.Location = New System.Drawing.Point(15, 55)
-        Me.lf.Name = "lf"
-        Me.lf.Size = New System.Drawing.Size(540, 246)
-        Me.lf.TabIndex = 1
-        Me.lf.TabStop = False
+        Me._optionsGroup.Controls.Add(Me.chkAttribute0)
+        Me._optionsGroup.Controls.Add(Me.chkAttribute1)
+        Me._optionsGroup.Controls.Add(Me.chkAttribute2)
+        Me._optionsGroup.Controls.Add(Me.chkAttribute3)
+        Me._optionsGroup.Controls.Add(Me.chkAttribute4)
+        Me._optionsGroup.Controls.Add(Me.chkAttribute5)
+        Me._optionsGroup.Controls.Add(Me.chkAttribute6)
+        Me._optionsGroup.Controls.Add(Me.chkAttribute7)
+        Me._optionsGroup.Controls.Add(Me.chkAttribute8)
+        Me._optionsGroup.Controls.Add(Me.chkAttribute9)
+        Me._optionsGroup.Controls.Add(Me.chkAttribute10)
+        Me._optionsGroup.Controls.Add(Me.chkAttribute11)
+        Me._optionsGroup.Controls.Add(Me.chkAttribute12)
+        Me._optionsGroup.Controls.Add(Me.chkAttribute13)
+        Me._optionsGroup.Controls.Add(Me.chkAttribute14)
+        Me._optionsGroup.Controls.Add(Me.chkAttribute15)
+        Me._optionsGroup.Controls.Add(Me.chkAttribute16)
+        Me._optionsGroup.Controls.Add(Me.chkAttribute17)
+        Me._optionsGroup.Controls.Add(Me.chkAttribute18)
+        Me._optionsGroup.Controls.Add(Me.chkAttribute19)
+        Me._optionsGroup.Controls.Add(Me.chkAttribute20)
+        Me._optionsGroup.Controls.Add(Me.chkAttribute21)
+        Me._optionsGroup.Controls.Add(Me.chkAttribute22)
+        Me._optionsGroup.Controls.Add(Me.chkAttribute23)
+        Me._optionsGroup.Controls.Add(Me.chkAttribute24)
+        Me._optionsGroup.Location = New System.Drawing.Point(15, 55)
+        Me._optionsGroup.Name = "_optionsGroup"
+        Me._optionsGroup.Size = New System.Drawing.Size(540, 246)
+        Me._optionsGroup.TabIndex = 1
+        Me._optionsGroup.TabStop = False
         'chkAttribute0
         Me.chkAttribute0.AutoSize = True
         Me.chkAttribute0.Location = New System.Drawing.Point(19, 22)
@@ -264,35 +264,35 @@ Partial Class AttributeNavigation
         Me.chkAttribute24.TabIndex = 24
         Me.chkAttribute24.Text = UiStrings.Column27Header
         Me.chkAttribute24.UseVisualStyleBackColor = True
-        'lg
-        Me.lg.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.lg.AutoSize = True
-        Me.lg.Checked = True
-        Me.lg.CheckState = System.Windows.Forms.CheckState.Checked
-        Me.lg.Location = New System.Drawing.Point(34, 307)
-        Me.lg.Name = "lg"
-        Me.lg.TabIndex = 2
-        Me.lg.Text = UiStrings.EnabledCheckText
-        Me.lg.UseVisualStyleBackColor = True
+        '_saveSettingsCheck
+        Me._saveSettingsCheck.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me._saveSettingsCheck.AutoSize = True
+        Me._saveSettingsCheck.Checked = True
+        Me._saveSettingsCheck.CheckState = System.Windows.Forms.CheckState.Checked
+        Me._saveSettingsCheck.Location = New System.Drawing.Point(34, 307)
+        Me._saveSettingsCheck.Name = "_saveSettingsCheck"
+        Me._saveSettingsCheck.TabIndex = 2
+        Me._saveSettingsCheck.Text = UiStrings.SaveSettingsCheckText
+        Me._saveSettingsCheck.UseVisualStyleBackColor = True
         'AttributeNavigation
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.White
-        Me.Controls.Add(Me.lg)
-        Me.Controls.Add(Me.lf)
+        Me.Controls.Add(Me._saveSettingsCheck)
+        Me.Controls.Add(Me._optionsGroup)
         Me.Controls.Add(Me.lblAction)
         Me.Name = "AttributeNavigation"
         Me.Size = New System.Drawing.Size(574, 336)
-        Me.lf.ResumeLayout(False)
-        Me.lf.PerformLayout()
+        Me._optionsGroup.ResumeLayout(False)
+        Me._optionsGroup.PerformLayout()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
     End Sub
 
     Private lblAction As System.Windows.Forms.Label
-    Public lf As System.Windows.Forms.GroupBox
-    Public lg As System.Windows.Forms.CheckBox
+    Public _optionsGroup As System.Windows.Forms.GroupBox
+    Public _saveSettingsCheck As System.Windows.Forms.CheckBox
     Private chkAttribute0 As System.Windows.Forms.CheckBox
     Private chkAttribute1 As System.Windows.Forms.CheckBox
     Private chkAttribute2 As System.Windows.Forms.CheckBox

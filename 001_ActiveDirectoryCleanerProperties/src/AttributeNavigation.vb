@@ -1,5 +1,6 @@
 ''' <summary>
-''' The users' column panel: one checkbox per user attribute in lf, and lg to save the choice.
+''' The users' column panel: one checkbox per user attribute in _optionsGroup, and
+''' _saveSettingsCheck to save the choice.
 ''' </summary>
 Public Class AttributeNavigation
 
@@ -8,9 +9,10 @@ Public Class AttributeNavigation
     End Sub
 
     ''' <summary>
-    ''' One attribute name per checkbox of lf, in its Controls order, each with its operator prefix.
+    ''' One attribute name per checkbox of _optionsGroup, in its Controls order, each with its
+    ''' operator prefix.
     ''' </summary>
-    Public Shared ឆ() As String = New String() {
+    Public Shared OptionNames() As String = New String() {
                                                   " userPrincipalName",
                                                   " cn",
                                                   " displayName",

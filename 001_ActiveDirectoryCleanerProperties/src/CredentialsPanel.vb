@@ -14,11 +14,11 @@ Partial Public Class CredentialsPanel
     ''' </summary>
     Private Sub CredentialsChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         If Me.UserNameTextBox.Text <> "" Then
-            MainForm.SearchRoot = Me.UserNameTextBox.Text
-            MainForm.SearchFilter = Me.PasswordTextBox.Text
+            MainForm.UserName = Me.UserNameTextBox.Text
+            MainForm.Password = Me.PasswordTextBox.Text
         Else
-            MainForm.SearchRoot = Nothing
-            MainForm.SearchFilter = Nothing
+            MainForm.UserName = Nothing
+            MainForm.Password = Nothing
         End If
     End Sub
 

@@ -128,51 +128,51 @@ Public Class DirectoryBrowserControl
     ''' Null items give an empty field. In CSV mode each value is quoted and its quote marks are
     ''' escaped. For {"a", Nothing, "b"} it writes "a";;"b".
     ''' </summary>
-    Public Shared Function FormatRecord(ByVal ss As String(), ByVal txttab As Boolean) As String
+    Public Shared Function FormatRecord(ByVal fields As String(), ByVal tabSeparated As Boolean) As String
         Dim sb As New System.Text.StringBuilder
-        Dim p As Boolean = True
+        Dim first As Boolean = True
         Dim s As String
 
-        For Each s In ss
-            If p Then
-                p = False
+        For Each s In fields
+            If first Then
+                first = False
             Else
-                sb.Append(If(txttab, ControlChars.Tab, ";"c))
+                sb.Append(If(tabSeparated, ControlChars.Tab, ";"c))
             End If
             If s IsNot Nothing Then
-                sb.Append(If(txttab, s, ControlChars.Quote & s.Replace(UiStrings.QuoteMark, UiStrings.EscapedQuoteMark) & ControlChars.Quote))
+                sb.Append(If(tabSeparated, s, ControlChars.Quote & s.Replace(UiStrings.QuoteMark, UiStrings.EscapedQuoteMark) & ControlChars.Quote))
             End If
         Next
         Return sb.ToString
     End Function
 
-    Public Shared Function FormatGrid(ByVal dgv As DataGridView, ByVal txttab As Boolean) As String
+    Public Shared Function FormatGrid(ByVal dgv As DataGridView, ByVal tabSeparated As Boolean) As String
         ' There is one slot per column except the check column. With 28 columns, the indexes run
         ' 0..26, giving 27 fields.
-        Dim ss(dgv.ColumnCount - 2) As String
+        Dim fields(dgv.ColumnCount - 2) As String
         Dim c As Integer
 
         For c = 1 To dgv.ColumnCount - 1
-            ss(c - 1) = dgv.Columns(c).HeaderText
+            fields(c - 1) = dgv.Columns(c).HeaderText
         Next
-        Dim sb As String = FormatRecord(ss, txttab) & UiStrings.HeaderLineEnd
+        Dim text As String = FormatRecord(fields, tabSeparated) & UiStrings.HeaderLineEnd
         Dim r As DataGridViewRow
         For Each r In dgv.Rows
             For c = 1 To dgv.ColumnCount - 1
                 ' Cell values are cast to String, and empty cells become empty fields.
-                ss(c - 1) = DirectCast(r.Cells(c).Value, String)
+                fields(c - 1) = DirectCast(r.Cells(c).Value, String)
             Next
-            sb = sb & FormatRecord(ss, txttab) & UiStrings.RowLineEnd
+            text = text & FormatRecord(fields, tabSeparated) & UiStrings.RowLineEnd
         Next
-        Return sb
+        Return text
     End Function
 
     Private Sub ViewMenuItem_Click(ByVal Sender As Object, ByVal e As EventArgs)
         ' A new GUID name per view keeps an export already open in the viewer from being
         ' overwritten.
-        Dim p As String = System.Environment.GetEnvironmentVariable(UiStrings.TempVariable) & UiStrings.PathSeparator & System.Guid.NewGuid().ToString & UiStrings.ExportFileExtension
-        System.IO.File.WriteAllText(p, FormatGrid(Grid, False), System.Text.Encoding.Default)
-        System.Diagnostics.Process.Start(UiStrings.ViewerProgram, UiStrings.ViewerArguments & p & ControlChars.Quote)
+        Dim path As String = System.Environment.GetEnvironmentVariable(UiStrings.TempVariable) & UiStrings.PathSeparator & System.Guid.NewGuid().ToString & UiStrings.ExportFileExtension
+        System.IO.File.WriteAllText(path, FormatGrid(Grid, False), System.Text.Encoding.Default)
+        System.Diagnostics.Process.Start(UiStrings.ViewerProgram, UiStrings.ViewerArguments & path & ControlChars.Quote)
     End Sub
 
     Private Sub SaveMenuItem_Click(ByVal Sender As Object, ByVal e As EventArgs)

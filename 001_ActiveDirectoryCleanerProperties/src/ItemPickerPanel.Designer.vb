@@ -42,7 +42,7 @@ Partial Class ItemPickerPanel
         Me.btnRefresh.TabIndex = 3
         Me.btnRefresh.Text = UiStrings.PickerRefreshButtonText
         Me.btnRefresh.UseVisualStyleBackColor = True
-        AddHandler btnRefresh.Click, AddressOf Me.listNormalVisual
+        AddHandler btnRefresh.Click, AddressOf Me.RefreshButton_Click
         '
         '_sourceList
         '

@@ -5,20 +5,20 @@ Public Class ItemPickerPanel
     Private Sub SourceList_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
         ' Clear first, or names from the previous selection would stay listed with the new ones.
         targetList.Clear()
-        Dim var_item As ListViewItem
+        Dim sourceItem As ListViewItem
 
-        Dim iter_item_field As String
-        Dim cur_ListView As ListViewItem
+        Dim controller As String
+        Dim targetItem As ListViewItem
 
-        For Each var_item In _sourceList.SelectedItems
+        For Each sourceItem In _sourceList.SelectedItems
             ' Each selected source adds its own names. A name found under two sources is listed
             ' twice, and each copy's tooltip shows its source.
-            For Each iter_item_field In ActiveDirectoryHelper.GetOrganizationalUnitNames(var_item.Text, MainForm.SearchRoot, MainForm.SearchFilter)
-                cur_ListView = targetList.Items.Add(iter_item_field)
-                cur_ListView.ImageIndex = 3
-                cur_ListView.ToolTipText = var_item.Text
+            For Each controller In ActiveDirectoryHelper.GetDomainControllerNames(sourceItem.Text, MainForm.UserName, MainForm.Password)
+                targetItem = targetList.Items.Add(controller)
+                targetItem.ImageIndex = 3
+                targetItem.ToolTipText = sourceItem.Text
                 ' Ticked unless excluded, so names never seen before start ticked.
-                cur_ListView.Checked = Not Me._excludedItems.ContainsKey(iter_item_field)
+                targetItem.Checked = Not Me._excludedItems.ContainsKey(controller)
             Next
         Next
     End Sub
@@ -26,20 +26,20 @@ Public Class ItemPickerPanel
     Public _excludedItems As New Hashtable(1024, 0.5F)
 
     'listview
-    Private Sub listNormalVisual(ByVal sender As Object, ByVal e As EventArgs)
-        Dim var_idx As ListViewItem
-        For Each var_idx In targetList.Items
+    Private Sub RefreshButton_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim item As ListViewItem
+        For Each item In targetList.Items
             ' Skip items whose tick already agrees with the table. Only ticked-but-excluded or
             ' unticked-but-not-excluded items get past this. That means Add never meets a
             ' duplicate key.
-            If var_idx.Checked <> Me._excludedItems.ContainsKey(var_idx.Text) Then
+            If item.Checked <> Me._excludedItems.ContainsKey(item.Text) Then
                 Continue For
             End If
 
-            If var_idx.Checked Then
-                Me._excludedItems.Remove(var_idx.Text)
+            If item.Checked Then
+                Me._excludedItems.Remove(item.Text)
             Else
-                Me._excludedItems.Add(var_idx.Text, Nothing)
+                Me._excludedItems.Add(item.Text, Nothing)
             End If
         Next
 

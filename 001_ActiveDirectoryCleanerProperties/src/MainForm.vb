@@ -46,7 +46,7 @@ Public Class MainForm
         & UiStrings.SettingsFileName
     Private _scanLock As New Object
     Public Shared ScanThread As Thread = Nothing, ScanInProgress As Boolean = False,
-    SearchRoot As String = Nothing, SearchFilter As String = Nothing
+    UserName As String = Nothing, Password As String = Nothing
     Private Shared _sharedLock As New Object
 
 
@@ -80,7 +80,7 @@ Public Class MainForm
         sourceView = nav_domaincontrollers1._sourceList
         targetView = nav_domaincontrollers1.targetList
         browserTree = OuBrowser.OuTreeView
-        OuBrowser.អ.ImageList = Icons
+        OuBrowser.ChosenTreeView.ImageList = Icons
         browserTree.ImageList = Icons
         targetView.SmallImageList = Icons
         sourceView.SmallImageList = Icons
@@ -111,12 +111,12 @@ Public Class MainForm
         ActivatePanels(pnl_users, OuBrowser)
         btnStart.TextCtrl = UiStrings.StartButtonText
         Cursor.Current = Cursors.WaitCursor
-        OuBrowser.ឞ.Text = UiStrings.UsersBrowserTitle
-        OuBrowser.រ.Items.Clear()
-        OuBrowser.រ.Items.Add(UiStrings.DomainPrompt)
+        OuBrowser.TitleLabel.Text = UiStrings.UsersBrowserTitle
+        OuBrowser.DomainsCombo.Items.Clear()
+        OuBrowser.DomainsCombo.Items.Add(UiStrings.DomainPrompt)
         OuBrowser.OuTreeView.Nodes.Clear()
         If Not OuBrowser.SelectedPath = UiStrings.UserKind Then
-            OuBrowser.អ.Nodes.Clear()
+            OuBrowser.ChosenTreeView.Nodes.Clear()
         End If
         ' SelectedPath records which account kind the browser was opened for. Refresh and Start read it later
         ' to choose between the computer panel and the user panel.
@@ -124,7 +124,7 @@ Public Class MainForm
         Dim domain As String
 
         For Each domain In ActiveDirectoryHelper.GetDomains()
-            OuBrowser.រ.Items.Add(domain)
+            OuBrowser.DomainsCombo.Items.Add(domain)
         Next
         Cursor.Current = Cursors.Default
 
@@ -139,18 +139,18 @@ Public Class MainForm
         btnStart.TextCtrl = UiStrings.StartButtonText
         Cursor.Current = Cursors.WaitCursor
 
-        OuBrowser.ឞ.Text = UiStrings.ComputersBrowserTitle
-        OuBrowser.រ.Items.Clear()
-        OuBrowser.រ.Items.Add(UiStrings.DomainPrompt)
+        OuBrowser.TitleLabel.Text = UiStrings.ComputersBrowserTitle
+        OuBrowser.DomainsCombo.Items.Clear()
+        OuBrowser.DomainsCombo.Items.Add(UiStrings.DomainPrompt)
         OuBrowser.OuTreeView.Nodes.Clear()
         If OuBrowser.SelectedPath = UiStrings.UserKind Then
-            OuBrowser.អ.Nodes.Clear()
+            OuBrowser.ChosenTreeView.Nodes.Clear()
         End If
         OuBrowser.SelectedPath = UiStrings.ComputerKind
         Dim domains As ArrayList = ActiveDirectoryHelper.GetDomains(), domain As String
         If domains IsNot Nothing Then
             For Each domain In domains
-                OuBrowser.រ.Items.Add(domain)
+                OuBrowser.DomainsCombo.Items.Add(domain)
             Next
         End If
         Cursor.Current = Cursors.Default
@@ -188,13 +188,13 @@ Public Class MainForm
             If nav_user_properties.Visible Then
                 ' Settings are written only when the panel's checkbox is checked. Otherwise the
                 ' file keeps its previous filters.
-                If nav_user_properties.lg.Checked Then SaveSettings()
+                If nav_user_properties._saveSettingsCheck.Checked Then SaveSettings()
                 _ScanType = UiStrings.UserKind
                 ActivatePanels(pnl_users, nav_scanning)
                 btnStart.TextCtrl = UiStrings.HomeButtonText
                 RunScan(UiStrings.UserKind)
             ElseIf nav_computer_properties1.Visible Then
-                If nav_computer_properties1._enabledCheck.Checked Then SaveSettings()
+                If nav_computer_properties1._saveSettingsCheck.Checked Then SaveSettings()
                 _ScanType = UiStrings.ComputerKind
                 ActivatePanels(pnl_users, nav_scanning)
                 btnStart.TextCtrl = UiStrings.HomeButtonText
@@ -295,7 +295,7 @@ Public Class MainForm
         ' One '0' or '1' is written per checkbox, in Controls order. If checkboxes are added,
         ' removed or reordered, the saved flags shift onto different boxes. Every control in this
         ' group must be a CheckBox or the cast fails.
-        For Each chk In nav_user_properties.lf.Controls
+        For Each chk In nav_user_properties._optionsGroup.Controls
             builder.Append(If(chk.Checked, "1"c, "0"c))
         Next
         builder.Append(UiStrings.SettingsLineEnd)
@@ -332,7 +332,7 @@ Public Class MainForm
                 Select Case index
                     Case 0
                         'userfilter
-                        For Each chk As CheckBox In nav_user_properties.lf.Controls
+                        For Each chk As CheckBox In nav_user_properties._optionsGroup.Controls
                             ' Each checkbox takes one leading character. A line shorter than the
                             ' number of checkboxes throws here.
                             chk.Checked = value(0) <> "0"c
@@ -438,7 +438,7 @@ Public Class MainForm
 
             ' Only the descendants of each top-level node are enqueued, not the top-level node
             ' itself.
-            For Each node As TreeNode In OuBrowser.អ.Nodes
+            For Each node As TreeNode In OuBrowser.ChosenTreeView.Nodes
                 EnqueueContainers(args, node)
             Next
 
@@ -459,7 +459,7 @@ Public Class MainForm
                 Dim server As String = SplitLdapPath(CStr(node.Tag), query)
                 If Not servers.ContainsKey(server) Then
                     Dim names As New ArrayList
-                    For Each name As String In ActiveDirectoryHelper.GetOrganizationalUnitNames(server, SearchRoot, SearchFilter)
+                    For Each name As String In ActiveDirectoryHelper.GetDomainControllerNames(server, UserName, Password)
                         ' Excluded names are dropped before any path is built from them.
                         If Not nav_domaincontrollers1._excludedItems.ContainsKey(name) _
                             Then names.Add(name)
@@ -809,8 +809,8 @@ Public Class MainForm
 
         Else
             grid = form.nav_scanning.Grid
-            options = form.nav_user_properties.lf
-            names = AttributeNavigation.ឆ
+            options = form.nav_user_properties._optionsGroup
+            names = AttributeNavigation.OptionNames
             grid.Columns(1).HeaderText = UiStrings.UserColumnHeader
         End If
     End Sub

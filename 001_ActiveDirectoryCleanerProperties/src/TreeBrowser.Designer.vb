@@ -12,26 +12,26 @@ Partial Class TreeBrowser
     Private components As System.ComponentModel.IContainer = Nothing
 
     Private Sub InitializeComponent()
-        Me.ឞ = New System.Windows.Forms.Label
-        Me.រ = New System.Windows.Forms.ComboBox
+        Me.TitleLabel = New System.Windows.Forms.Label
+        Me.DomainsCombo = New System.Windows.Forms.ComboBox
         Me.OuTreeView = New System.Windows.Forms.TreeView
-        Me.អ = New System.Windows.Forms.TreeView
+        Me.ChosenTreeView = New System.Windows.Forms.TreeView
         Me.AddButton = New System.Windows.Forms.Button
         Me.RemoveButton = New System.Windows.Forms.Button
         Me.SuspendLayout()
         'title
-        Me.ឞ.AutoSize = True
-        Me.ឞ.Font = New System.Drawing.Font("Arial", 14.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.ឞ.Location = New System.Drawing.Point(15, 17)
-        Me.ឞ.Name = "TitleLabel"
-        Me.ឞ.TabIndex = 0
+        Me.TitleLabel.AutoSize = True
+        Me.TitleLabel.Font = New System.Drawing.Font("Arial", 14.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TitleLabel.Location = New System.Drawing.Point(15, 17)
+        Me.TitleLabel.Name = "TitleLabel"
+        Me.TitleLabel.TabIndex = 0
         'domains
-        Me.រ.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.រ.Location = New System.Drawing.Point(19, 52)
-        Me.រ.Name = "DomainsCombo"
-        Me.រ.Size = New System.Drawing.Size(260, 21)
-        Me.រ.TabIndex = 1
-        AddHandler Me.រ.SelectedIndexChanged, AddressOf Me.Domains_SelectedIndexChanged
+        Me.DomainsCombo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.DomainsCombo.Location = New System.Drawing.Point(19, 52)
+        Me.DomainsCombo.Name = "DomainsCombo"
+        Me.DomainsCombo.Size = New System.Drawing.Size(260, 21)
+        Me.DomainsCombo.TabIndex = 1
+        AddHandler Me.DomainsCombo.SelectedIndexChanged, AddressOf Me.Domains_SelectedIndexChanged
         'OuTreeView
         Me.OuTreeView.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                     Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
@@ -57,24 +57,24 @@ Partial Class TreeBrowser
         Me.RemoveButton.UseVisualStyleBackColor = True
         AddHandler Me.RemoveButton.Click, AddressOf Me.RemoveButton_Click
         'chosen containers
-        Me.អ.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+        Me.ChosenTreeView.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                     Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.អ.HideSelection = False
-        Me.អ.Location = New System.Drawing.Point(321, 80)
-        Me.អ.Name = "ChosenTreeView"
-        Me.អ.Size = New System.Drawing.Size(240, 250)
-        Me.អ.TabIndex = 5
+        Me.ChosenTreeView.HideSelection = False
+        Me.ChosenTreeView.Location = New System.Drawing.Point(321, 80)
+        Me.ChosenTreeView.Name = "ChosenTreeView"
+        Me.ChosenTreeView.Size = New System.Drawing.Size(240, 250)
+        Me.ChosenTreeView.TabIndex = 5
         'TreeBrowser
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.White
-        Me.Controls.Add(Me.អ)
+        Me.Controls.Add(Me.ChosenTreeView)
         Me.Controls.Add(Me.RemoveButton)
         Me.Controls.Add(Me.AddButton)
         Me.Controls.Add(Me.OuTreeView)
-        Me.Controls.Add(Me.រ)
-        Me.Controls.Add(Me.ឞ)
+        Me.Controls.Add(Me.DomainsCombo)
+        Me.Controls.Add(Me.TitleLabel)
         Me.Name = "TreeBrowser"
         Me.Size = New System.Drawing.Size(574, 336)
         Me.ResumeLayout(False)
@@ -82,10 +82,10 @@ Partial Class TreeBrowser
 
     End Sub
 
-    Public ឞ As System.Windows.Forms.Label
-    Public រ As System.Windows.Forms.ComboBox
+    Public TitleLabel As System.Windows.Forms.Label
+    Public DomainsCombo As System.Windows.Forms.ComboBox
     Public OuTreeView As System.Windows.Forms.TreeView
-    Public អ As System.Windows.Forms.TreeView
+    Public ChosenTreeView As System.Windows.Forms.TreeView
     Private AddButton As System.Windows.Forms.Button
     Private RemoveButton As System.Windows.Forms.Button
 

@@ -19,10 +19,10 @@ Public Class TreeBrowser
     ''' </summary>
     Private Sub Domains_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
         OuTreeView.Nodes.Clear()
-        If រ.SelectedIndex < 1 Then Exit Sub
+        If DomainsCombo.SelectedIndex < 1 Then Exit Sub
         Cursor.Current = Cursors.WaitCursor
-        Dim domain As String = CStr(រ.SelectedItem)
-        Dim root As System.DirectoryServices.DirectoryEntry = ActiveDirectoryHelper.ConnectToDomain(domain, UiStrings.DefaultNamingContext, MainForm.SearchRoot, MainForm.SearchFilter)
+        Dim domain As String = CStr(DomainsCombo.SelectedItem)
+        Dim root As System.DirectoryServices.DirectoryEntry = ActiveDirectoryHelper.ConnectToDomain(domain, UiStrings.DefaultNamingContext, MainForm.UserName, MainForm.Password)
         If root IsNot Nothing Then
             Dim node As TreeNode = AddNode(OuTreeView.Nodes, domain, root.Path, ActiveDirectoryHelper.GetObjectKind(root.Name))
             LoadChildren(node)
@@ -61,11 +61,11 @@ Public Class TreeBrowser
             domainNode = domainNode.Parent
         End While
         Dim top As TreeNode = Nothing
-        For Each node As TreeNode In អ.Nodes
+        For Each node As TreeNode In ChosenTreeView.Nodes
             If node.Text = domainNode.Text Then top = node
         Next
         If top Is Nothing Then
-            top = AddNode(អ.Nodes, domainNode.Text, domainNode.Tag, domainNode.ImageIndex)
+            top = AddNode(ChosenTreeView.Nodes, domainNode.Text, domainNode.Tag, domainNode.ImageIndex)
         End If
         If selected Is domainNode Then
             top.Nodes.Clear()
@@ -81,7 +81,7 @@ Public Class TreeBrowser
     ''' Removes the selected node, with its subtree, from the chosen tree.
     ''' </summary>
     Private Sub RemoveButton_Click(ByVal sender As Object, ByVal e As EventArgs)
-        If អ.SelectedNode IsNot Nothing Then អ.SelectedNode.Remove()
+        If ChosenTreeView.SelectedNode IsNot Nothing Then ChosenTreeView.SelectedNode.Remove()
     End Sub
 
 End Class

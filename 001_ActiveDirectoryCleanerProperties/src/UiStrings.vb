@@ -126,8 +126,6 @@ Friend NotInheritable Class UiStrings
     Public Const DomainPrompt As String = "<choose a domain>"
     Public Const EnableMenuItemName As String = "EnableMenuItem"
     Public Const EnableMenuItemText As String = "Enable"
-    Public Const EnabledCheckName As String = "_enabledCheck"
-    Public Const EnabledCheckText As String = "Save these settings"
     Public Const EnabledText As String = " Yes"
     Public Const ErrorCaption As String = "Error"
     Public Const ErrorPrefix As String = "Error: "
@@ -249,6 +247,8 @@ Friend NotInheritable Class UiStrings
     Public Const RowLineEnd As String = vbCrLf
     Public Const SaveMenuItemName As String = "SaveMenuItem"
     Public Const SaveMenuItemText As String = "Save as CSV"
+    Public Const SaveSettingsCheckName As String = "_saveSettingsCheck"
+    Public Const SaveSettingsCheckText As String = "Save these settings"
     Public Const SaveTextMenuItemName As String = "SaveTextMenuItem"
     Public Const SaveTextMenuItemText As String = "Save as text"
     Public Const ScanErrorPrefix As String = " Error: "

@@ -17,8 +17,8 @@ Public Class JobTests
         WaitForScan()
         form.Close()
         form.Dispose()
-        MainForm.SearchRoot = Nothing
-        MainForm.SearchFilter = Nothing
+        MainForm.UserName = Nothing
+        MainForm.Password = Nothing
     End Sub
 
     <Fact>
@@ -28,8 +28,8 @@ Public Class JobTests
         Assert.True(connect.Visible)
         connect.UserNameTextBox.Text = "Administrator"
         connect.PasswordTextBox.Text = "Secret123"
-        Assert.Equal("Administrator", MainForm.SearchRoot)
-        Assert.Equal("Secret123", MainForm.SearchFilter)
+        Assert.Equal("Administrator", MainForm.UserName)
+        Assert.Equal("Secret123", MainForm.Password)
         Click(form, "btnShowDomains")
         form.nav_domaincontrollers1._sourceList.Items(0).Selected = True
         Assert.Equal(2, form.nav_domaincontrollers1.targetList.Items.Count)
@@ -56,7 +56,7 @@ Public Class JobTests
         Assert.Equal({"localhost:3891", "localhost:3892"}, (From item As ListViewItem In picker.targetList.Items Select item.Text).ToArray())
         Assert.True(picker.targetList.Items(1).Checked)
         picker.targetList.Items(1).Checked = False
-        Raise(picker, "listNormalVisual")
+        Raise(picker, "RefreshButton_Click")
         Assert.True(picker._excludedItems.ContainsKey("localhost:3892"))
         Assert.Equal("localhost:3892", IO.File.ReadAllLines(SettingsPath)(4))
 
@@ -70,33 +70,33 @@ Public Class JobTests
     Public Sub BrowserChoosesAndRemovesContainersAndSwitchingKindsClearsThem()
         Click(form, "btnShowUsers")
         Dim browser As TreeBrowser = form.OuBrowser
-        Assert.Equal(2, browser.រ.Items.Count)
-        browser.រ.SelectedIndex = 1
+        Assert.Equal(2, browser.DomainsCombo.Items.Count)
+        browser.DomainsCombo.SelectedIndex = 1
         Dim staff As TreeNode = FindNode(browser.OuTreeView.Nodes, "OU=Staff")
         Assert.Equal("LDAP://example.test/OU=Staff,DC=example,DC=test", staff.Tag)
         Assert.NotNull(FindNode(staff.Nodes, "OU=Sales"))
         browser.OuTreeView.SelectedNode = staff
         Raise(browser, "AddButton_Click")
-        Assert.Equal("example.test", browser.អ.Nodes(0).Text)
-        Dim chosen As TreeNode = browser.អ.Nodes(0).Nodes(0)
+        Assert.Equal("example.test", browser.ChosenTreeView.Nodes(0).Text)
+        Dim chosen As TreeNode = browser.ChosenTreeView.Nodes(0).Nodes(0)
         Assert.Equal("OU=Staff", chosen.Text)
         Assert.NotNull(FindNode(chosen.Nodes, "CN=Alice Smith"))
-        browser.អ.SelectedNode = chosen
+        browser.ChosenTreeView.SelectedNode = chosen
         Raise(browser, "RemoveButton_Click")
-        Assert.Equal(0, browser.អ.Nodes(0).Nodes.Count)
+        Assert.Equal(0, browser.ChosenTreeView.Nodes(0).Nodes.Count)
 
         Raise(browser, "AddButton_Click")
         Click(form, "btnShowUsers")
-        Assert.Equal(1, browser.អ.Nodes.Count)
+        Assert.Equal(1, browser.ChosenTreeView.Nodes.Count)
         Click(form, "btnShowComputers")
-        Assert.Equal(0, browser.អ.Nodes.Count)
-        browser.រ.SelectedIndex = 1
+        Assert.Equal(0, browser.ChosenTreeView.Nodes.Count)
+        browser.DomainsCombo.SelectedIndex = 1
         browser.OuTreeView.SelectedNode = FindNode(browser.OuTreeView.Nodes, "OU=Workstations")
         Raise(browser, "AddButton_Click")
         Click(form, "btnShowComputers")
-        Assert.Equal(1, browser.អ.Nodes.Count)
+        Assert.Equal(1, browser.ChosenTreeView.Nodes.Count)
         Click(form, "btnShowUsers")
-        Assert.Equal(0, browser.អ.Nodes.Count)
+        Assert.Equal(0, browser.ChosenTreeView.Nodes.Count)
     End Sub
 
     <Fact>
@@ -106,7 +106,7 @@ Public Class JobTests
         Assert.Equal({"", "User", "Distinguished name", "Display name", "E-mail", "Last logon"}, headers.ToArray())
         Assert.Equal("0010010001" & New String("0"c, 15), IO.File.ReadAllLines(SettingsPath)(0))
         Using reopened As New MainForm()
-            Dim boxes As Control.ControlCollection = Part(Of AttributeNavigation)(reopened, "nav_user_properties").lf.Controls
+            Dim boxes As Control.ControlCollection = Part(Of AttributeNavigation)(reopened, "nav_user_properties")._optionsGroup.Controls
             Assert.True(CType(boxes(5), CheckBox).Checked)
             Assert.False(CType(boxes(1), CheckBox).Checked)
         End Using
@@ -159,7 +159,7 @@ Public Class JobTests
     Public Sub CancelEndsTheScanAndKeepsWhatItFound()
         AddAccounts(1100)
         Click(form, "btnShowUsers")
-        form.OuBrowser.រ.SelectedIndex = 1
+        form.OuBrowser.DomainsCombo.SelectedIndex = 1
         form.OuBrowser.OuTreeView.SelectedNode = form.OuBrowser.OuTreeView.Nodes(0)
         Raise(form.OuBrowser, "AddButton_Click")
         Click(form, "btnStart")

@@ -65,10 +65,10 @@ Public Class RuleTests
     <Fact>
     Public Sub AttributeArraysMatchTheirCheckboxGroups()
         Using form As New MainForm()
-            Dim users As GroupBox = Part(Of AttributeNavigation)(form, "nav_user_properties").lf
-            Assert.Equal(users.Controls.Count, AttributeNavigation.ឆ.Length)
+            Dim users As GroupBox = Part(Of AttributeNavigation)(form, "nav_user_properties")._optionsGroup
+            Assert.Equal(users.Controls.Count, AttributeNavigation.OptionNames.Length)
             Assert.Equal(form.nav_computer_properties1._optionsGroup.Controls.Count, AccountOptionsPanel.OptionNames.Length)
-            For Each name As String In AttributeNavigation.ឆ.Concat(AccountOptionsPanel.OptionNames)
+            For Each name As String In AttributeNavigation.OptionNames.Concat(AccountOptionsPanel.OptionNames)
                 Assert.True(name(0) < "0"c, name)
             Next
             Assert.Equal("&ipAddress", AccountOptionsPanel.OptionNames(10))
@@ -80,7 +80,7 @@ Public Class RuleTests
     Public Sub AShortFilterLineStopsReadingTheSettings()
         IO.File.WriteAllLines(SettingsPath, {"10", New String("1"c, 13), "Administrator", "", "localhost:3892"})
         Using form As New MainForm()
-            Assert.True(CType(Part(Of AttributeNavigation)(form, "nav_user_properties").lf.Controls(0), CheckBox).Checked)
+            Assert.True(CType(Part(Of AttributeNavigation)(form, "nav_user_properties")._optionsGroup.Controls(0), CheckBox).Checked)
             Assert.Equal("", Part(Of CredentialsPanel)(form, "nav_connect").UserNameTextBox.Text)
             Assert.Empty(form.nav_domaincontrollers1._excludedItems)
         End Using

@@ -106,11 +106,11 @@ Friend Module TestHost
     ''' </summary>
     Public Sub Scan(ByVal form As MainForm, ByVal computers As Boolean, ByVal container As String, ByVal ParamArray ticked() As Integer)
         Click(form, If(computers, "btnShowComputers", "btnShowUsers"))
-        form.OuBrowser.រ.SelectedIndex = 1
+        form.OuBrowser.DomainsCombo.SelectedIndex = 1
         form.OuBrowser.OuTreeView.SelectedNode = FindNode(form.OuBrowser.OuTreeView.Nodes, container)
         Raise(form.OuBrowser, "AddButton_Click")
         Click(form, "btnStart")
-        Dim group As GroupBox = If(computers, form.nav_computer_properties1._optionsGroup, Part(Of AttributeNavigation)(form, "nav_user_properties").lf)
+        Dim group As GroupBox = If(computers, form.nav_computer_properties1._optionsGroup, Part(Of AttributeNavigation)(form, "nav_user_properties")._optionsGroup)
         For index As Integer = 0 To group.Controls.Count - 1
             CType(group.Controls(index), CheckBox).Checked = Array.IndexOf(ticked, index) >= 0
         Next
