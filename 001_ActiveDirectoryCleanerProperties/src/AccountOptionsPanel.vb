@@ -23,7 +23,7 @@ Public Class AccountOptionsPanel
     ''' <summary>
     ''' Returns display text for one field. An unmatched field gives UnknownFieldText.
     ''' </summary>
-    Public Shared Function FormatPropertyValue(ByVal child As DirectoryEntry, ByVal field As String, ByVal sp As String) As String
+    Public Shared Function FormatPropertyValue(ByVal child As DirectoryEntry, ByVal field As String, ByVal server As String) As String
 
         Dim flag As Boolean = False
         Dim intValue As Integer = 0
@@ -31,7 +31,7 @@ Public Class AccountOptionsPanel
 
         Select Case field
             Case UiStrings.LastLogonServerField
-                Return "!" & sp & "#" & ActiveDirectoryHelper.JoinFileTimeValues(child, UiStrings.LastLogonProperty)
+                Return "!" & server & "#" & ActiveDirectoryHelper.JoinFileTimeValues(child, UiStrings.LastLogonProperty)
             Case UiStrings.AccountDisabledField
 
                 ' The empty Catch leaves intValue at 0, so an unreadable or missing value shows as
@@ -54,10 +54,10 @@ Public Class AccountOptionsPanel
                     intValue = CType(child.Properties(UiStrings.AccountControlProperty).Value, Integer)
                 Catch
                 End Try
-                Dim varVal As Integer = intValue And &H10
+                Dim lockedBit As Integer = intValue And &H10
 
                 ' Without the 0x10 bit, the result is a single space rather than a time.
-                If varVal <> 0 Then
+                If lockedBit <> 0 Then
                     Return "!" & ActiveDirectoryHelper.JoinFileTimeValues(child, UiStrings.LockoutTimeProperty)
                 Else
                     Return " "
@@ -96,29 +96,29 @@ Public Class AccountOptionsPanel
                 Return (BoolToText(flag))
 
             Case UiStrings.IpAddressField
-                Dim varOutput As String = ""
+                Dim output As String = ""
 
                 Try
                     ' Only the first host value is resolved. A missing value or a failed lookup
-                    ' leaves varOutput empty.
+                    ' leaves output empty.
                     Dim addresses() As System.Net.IPAddress = System.Net.Dns.GetHostEntry(child.Properties(UiStrings.HostNameProperty)(0).ToString).AddressList
 
                     Dim address As System.Net.IPAddress
 
                     For Each address In addresses
-                        varOutput = varOutput & address.ToString & UiStrings.AddressSeparator
+                        output = output & address.ToString & UiStrings.AddressSeparator
                     Next
 
                 Catch
 
                 End Try
 
-                If varOutput = "" Then
+                If output = "" Then
                     Return UiStrings.NoAddressText
                 Else
                     ' Drops the last two characters after the final address and adds a leading
                     ' space.
-                    Return " " & varOutput.Substring(0, varOutput.Length - 2)
+                    Return " " & output.Substring(0, output.Length - 2)
                 End If
 
         End Select
