@@ -180,11 +180,9 @@ namespace LandaLia
 			// The caption always starts 5 pixels to the right of the image's right edge, at a
 			// fixed y of 4.
 			x = pictureLocation().X + bmp.Width+5;
-			float y = (float)4;
+			float y = 4;
 
-			PointF fp = new PointF(x, y);
-
-			return fp;
+			return new PointF(x, y);
 
 		}
 
@@ -196,7 +194,7 @@ namespace LandaLia
 		/// </returns>
 		public PointF pictureLocation()
 		{
-			return (PointF)ImageLocation;
+			return ImageLocation;
 		}
 
 		/// <summary>
@@ -812,10 +810,10 @@ namespace LandaLia
 
 		protected override void WndProc(ref Message m)
 		{
-			const float WM_KEYDOWN = 0x100;
-			// A key-down message with this key code is consumed here and never reaches the base
+			const int WM_KEYDOWN = 0x100;
+			// A key-down message of the Delete key is consumed here and never reaches the base
 			// control.
-			if (m.Msg == WM_KEYDOWN && ((int)m.WParam) == 46)
+			if (m.Msg == WM_KEYDOWN && (int)m.WParam == (int)Keys.Delete)
 			{
                 Console.WriteLine("ffs");
 				return;

@@ -60,12 +60,12 @@ namespace LandaLia
 
         protected override void WndProc(ref System.Windows.Forms.Message m)
         {
-            int WM_KEYDOWN = 0x100;
-            // Key code 46 is dropped so that key press never reaches the designer while this tab
-            // has focus.
+            const int WM_KEYDOWN = 0x100;
+            // The Delete key is dropped so that key press never reaches the designer while this
+            // tab has focus.
             if (m.Msg == WM_KEYDOWN)
             {
-                if ((int)m.WParam == 46)
+                if ((int)m.WParam == (int)Keys.Delete)
                 {
                     return;
                 }
