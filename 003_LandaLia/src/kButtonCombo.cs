@@ -108,14 +108,14 @@ namespace LandaLia
     /// Handles the combo's own Resize, not a child's, so the left button keeps filling the space
     /// beside or above the docked arrow button.
     /// </summary>
-    private void kButton2_Resize(object sender, System.EventArgs e)
+    private void kButtonCombo_Resize(object sender, System.EventArgs e)
     {
       Repaint(false);
     }
 
     /// <summary>
     /// Hovering either half highlights the other half too, so the pair lights up as one control.
-    /// Each child presumably handles its own highlight.
+    /// Each child lights itself up on its own OnMouseEnter.
     /// </summary>
     private void kButtonRight_MouseEnter(object sender, System.EventArgs e)
     {
@@ -710,7 +710,7 @@ namespace LandaLia
             this.Controls.Add(this.kButtonRight);
             this.Name = "kButtonCombo";
             this.Size = new System.Drawing.Size(136, 51);
-            this.Resize += new System.EventHandler(this.kButton2_Resize);
+            this.Resize += new System.EventHandler(this.kButtonCombo_Resize);
             this.ResumeLayout(false);
 
 		}

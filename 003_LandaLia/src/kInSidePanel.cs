@@ -51,7 +51,7 @@ namespace LandaLia
             kButtonAnchor.IsAnchor = true;
             kButtonAnchor.CornerFeather = 1;
             kButtonAnchor.Size = new Size(14, 14);
-            kButtonAnchor.Click += new EventHandler(lAnchor_OnClick);
+            kButtonAnchor.Click += new EventHandler(kButtonAnchor_Click);
             Controls.Add(kButtonAnchor);
         }
 
@@ -229,7 +229,7 @@ namespace LandaLia
             Refresh();
         }
 
-        void lAnchor_OnClick(object sender, EventArgs e)
+        void kButtonAnchor_Click(object sender, EventArgs e)
         {
             // With no AnchorClick subscriber the delegate is null and nothing is called.
             if (_AnchorClick != null) _AnchorClick(sender, e);
@@ -239,8 +239,7 @@ namespace LandaLia
         {
             // Centres the string across Width-1, e.g. Width 201 and text width 60 gives X = 70.
             float posX = (this.Width - sizeofString.Width - 1) / 2;
-            PointF Location = new PointF(posX, this.Height - _TextSize - 1);
-            return Location;
+            return new PointF(posX, this.Height - _TextSize - 1);
         }
 
         /// <summary>
