@@ -196,24 +196,24 @@ namespace ADQueryLib
                 SearchResult SR = Response[0];
 
                 System.DirectoryServices.ResultPropertyCollection rc = SR.Properties;
-                string str = "";
+                string output = "";
 
                 // Each property is written as a header, followed by its values one per indented
                 // line. Two blank lines separate the properties.
                 foreach (string propName in rc.PropertyNames)
                 {
-                    str = str + "Property - " + propName + Environment.NewLine;
-                    str = str + "Values: " + Environment.NewLine;
+                    output = output + "Property - " + propName + Environment.NewLine;
+                    output = output + "Values: " + Environment.NewLine;
 
                     foreach (object value in rc[propName])
                     {
-                        str = str + "           " + value.ToString() + Environment.NewLine;
+                        output = output + "           " + value.ToString() + Environment.NewLine;
                     }
 
-                    str = str + Environment.NewLine + Environment.NewLine; 
+                    output = output + Environment.NewLine + Environment.NewLine; 
                 }
 
-                return str;
+                return output;
             }
             catch (Exception err)
             {
@@ -279,9 +279,7 @@ namespace ADQueryLib
                 {
                     // This cast assumes the attribute holds a single binary value. A multi-valued
                     // attribute returns an object array, and the cast throws.
-                    byte[] value = (byte[])SingleHostInfo.Properties[PropertyName].Value;
-				
-                    return value;
+                    return (byte[])SingleHostInfo.Properties[PropertyName].Value;
                 }
                 else
                 {
@@ -349,7 +347,7 @@ namespace ADQueryLib
 
                 SearchResult SR = Response[0];
 
-                string temp = "";
+                string values = "";
                 
                 if (SR.Properties.Contains(PropertyName))
                 {
@@ -362,10 +360,10 @@ namespace ADQueryLib
                         
                         // Each value is followed by '|', so the result always ends in '|' when the
                         // attribute exists. Example: values "a" and "b" give "a|b|".
-                        temp = temp + value.ToString() + "|";
+                        values = values + value.ToString() + "|";
                     }
 				
-                    return temp;
+                    return values;
                 }
                 else
                 {
@@ -434,17 +432,13 @@ namespace ADQueryLib
                 
                 if (SingleHostInfo.Properties.Contains(PropertyName))
                 {
-                    long value = 0;
-
                     // The ADSI value for a large integer arrives as an IADsLargeInteger COM object
                     // with two 32-bit halves, not as a long.
-                    IADsLargeInteger InterTime = (IADsLargeInteger)SingleHostInfo.Properties[PropertyName].Value;
+                    IADsLargeInteger largeInt = (IADsLargeInteger)SingleHostInfo.Properties[PropertyName].Value;
                     // HighPart is signed and LowPart is read as unsigned, so the low word never
                     // sign-extends into the high one. Example: HighPart 1, LowPart -1 gives
                     // 4294967296 + 4294967295 = 8589934591.
-                    value = (InterTime.HighPart * 4294967296 + (uint)InterTime.LowPart);
-                
-                    return value;
+                    return largeInt.HighPart * 4294967296 + (uint)largeInt.LowPart;
                 }
                 else
                 {
@@ -751,7 +745,7 @@ namespace ADQueryLib
                 {
                     // A fresh large-integer COM object is built to hold the value, since the
                     // directory expects that type for this attribute.
-                    ActiveDs.IADsLargeInteger dLargeInt = (ActiveDs.IADsLargeInteger)new ActiveDs.LargeIntegerClass();
+                    ActiveDs.IADsLargeInteger dLargeInt = new ActiveDs.LargeIntegerClass();
                     // The arithmetic shift keeps the sign in the high word, so negative values
                     // round-trip through GetLargeIntProperty. Example: 8589934591 gives HighPart 1
                     // and LowPart -1.

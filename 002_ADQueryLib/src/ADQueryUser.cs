@@ -157,17 +157,13 @@ namespace ADQueryLib
 				ResultPropertyCollection ReturnBag;
 				ReturnBag = SearchEntry.Properties;
 				string ADOutput = "";
-				string PropertyName;
-				string PropertyValue;
-				foreach(object PropertyNameObject in ReturnBag.PropertyNames)
+				foreach(string PropertyName in ReturnBag.PropertyNames)
 				{
-					PropertyName = (string)PropertyNameObject;
 					ADOutput = ADOutput + "Property - " + PropertyName + System.Environment.NewLine;
 					ADOutput = ADOutput + "Values: " + System.Environment.NewLine;
-					foreach(object PropertyValueObject in ReturnBag[PropertyName])
+					foreach(object PropertyValue in ReturnBag[PropertyName])
 					{    
-						PropertyValue = PropertyValueObject.ToString();
-						ADOutput = ADOutput + "           " + PropertyValue + System.Environment.NewLine;
+						ADOutput = ADOutput + "           " + PropertyValue.ToString() + System.Environment.NewLine;
 					}
 					ADOutput = ADOutput + System.Environment.NewLine + System.Environment.NewLine;
 				}
@@ -225,8 +221,7 @@ namespace ADQueryLib
 					// The stored value is cast directly to byte[]. An attribute that is not
 					// binary, or that holds several values, makes the cast throw, and the
 					// exception is wrapped below.
-					byte[] returnValue = (byte[])PersonEntry.Properties[PropertyName].Value;
-					return returnValue;
+					return (byte[])PersonEntry.Properties[PropertyName].Value;
 				}
 				else
 				{
@@ -350,7 +345,6 @@ namespace ADQueryLib
 				// A missing attribute gives 0, which is the same result as a stored zero.
 				if(PersonEntry.Properties.Contains(PropertyName))
 				{
-					long returnValue = 0;
 					IADsLargeInteger lint;
 					// The value arrives as the ActiveDs large-integer COM object, not as a long.
 					lint = (IADsLargeInteger) PersonEntry.Properties[PropertyName].Value;	 
@@ -358,8 +352,7 @@ namespace ADQueryLib
 					// a negative low half adds its unsigned value instead of subtracting. For
 					// example, HighPart 1 and LowPart -1 give 4294967296 + 4294967295 =
 					// 8589934591.
-					returnValue = lint.HighPart * (long)Math.Pow(2,32) + (uint)lint.LowPart;
-					return returnValue;
+					return lint.HighPart * (long)Math.Pow(2,32) + (uint)lint.LowPart;
 				}
 				else
 				{
