@@ -19,7 +19,7 @@ Public Class DirectoryBrowserControl
     ''' </summary>
     Private Sub RefreshLink_Click(ByVal Sender As Object, ByVal e As EventArgs)
         If Not Grid.Visible Then Exit Sub
-        Host.RunScan(Host.OuBrowser.SelectedPath)
+        Host.RunScan(Host.OuBrowser.AccountKind)
     End Sub
 
     Private Sub Link_MouseHover(ByVal Sender As Object, ByVal e As System.EventArgs)

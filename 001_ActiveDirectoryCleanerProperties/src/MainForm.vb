@@ -115,12 +115,12 @@ Public Class MainForm
         OuBrowser.DomainsCombo.Items.Clear()
         OuBrowser.DomainsCombo.Items.Add(UiStrings.DomainPrompt)
         OuBrowser.OuTreeView.Nodes.Clear()
-        If Not OuBrowser.SelectedPath = UiStrings.UserKind Then
+        If Not OuBrowser.AccountKind = UiStrings.UserKind Then
             OuBrowser.ChosenTreeView.Nodes.Clear()
         End If
-        ' SelectedPath records which account kind the browser was opened for. Refresh and Start read it later
+        ' AccountKind records which account kind the browser was opened for. Refresh and Start read it later
         ' to choose between the computer panel and the user panel.
-        OuBrowser.SelectedPath = UiStrings.UserKind
+        OuBrowser.AccountKind = UiStrings.UserKind
         Dim domain As String
 
         For Each domain In ActiveDirectoryHelper.GetDomains()
@@ -143,10 +143,10 @@ Public Class MainForm
         OuBrowser.DomainsCombo.Items.Clear()
         OuBrowser.DomainsCombo.Items.Add(UiStrings.DomainPrompt)
         OuBrowser.OuTreeView.Nodes.Clear()
-        If OuBrowser.SelectedPath = UiStrings.UserKind Then
+        If OuBrowser.AccountKind = UiStrings.UserKind Then
             OuBrowser.ChosenTreeView.Nodes.Clear()
         End If
-        OuBrowser.SelectedPath = UiStrings.ComputerKind
+        OuBrowser.AccountKind = UiStrings.ComputerKind
         Dim domains As ArrayList = ActiveDirectoryHelper.GetDomains(), domain As String
         If domains IsNot Nothing Then
             For Each domain In domains
@@ -168,7 +168,7 @@ Public Class MainForm
             ActivatePanels(pnl_users, OuBrowser)
             btnRefresh.TextCtrl = UiStrings.BackButtonText
         ElseIf nav_scanning.Visible Then
-            If OuBrowser.SelectedPath = UiStrings.ComputerKind Then
+            If OuBrowser.AccountKind = UiStrings.ComputerKind Then
                 ActivatePanels(pnl_users, nav_computer_properties1)
             Else
                 ActivatePanels(pnl_users, nav_user_properties)
@@ -204,7 +204,7 @@ Public Class MainForm
                 ' Reloading here restores the saved checkbox states before the filter panel is
                 ' shown.
                 LoadSettings()
-                If OuBrowser.SelectedPath = UiStrings.ComputerKind Then
+                If OuBrowser.AccountKind = UiStrings.ComputerKind Then
                     ActivatePanels(pnl_users, nav_computer_properties1)
                 Else
                     ActivatePanels(pnl_users, nav_user_properties)

@@ -8,7 +8,7 @@ Public Class TreeBrowser
     ''' <summary>
     ''' The account kind the browser was opened for. Refresh and Start read it.
     ''' </summary>
-    Public SelectedPath As String = String.Empty
+    Public AccountKind As String = String.Empty
 
     Public Sub New()
         InitializeComponent()
